@@ -1,0 +1,52 @@
+Partial Class Form15
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents CheckBox2 As CheckBox
+    Friend WithEvents TextBox17 As TextBox
+    Friend WithEvents Label1 As Label
+    Friend WithEvents OpenFileDialog1 As OpenFileDialog
+    Friend WithEvents TextBox18 As TextBox
+    Friend WithEvents Label2 As Label
+    Friend WithEvents Button9 As Button
+    Friend WithEvents Panel1 As Panel
+    Friend WithEvents Button10 As Button
+    Friend WithEvents Label4 As Label
+    Friend WithEvents Label5 As Label
+    Friend WithEvents Label21 As Label
+    Friend WithEvents ProgressBar1 As ProgressBar
+    Friend WithEvents Label25 As Label
+    Friend WithEvents TextBox19 As TextBox
+    Friend WithEvents CheckBox3 As CheckBox
+    Friend WithEvents Panel2 As Panel
+    Friend WithEvents Label26 As Label
+    Friend WithEvents Label27 As Label
+    Friend WithEvents Label28 As Label
+    Friend WithEvents TextBox20 As TextBox
+    Friend WithEvents TextBox21 As TextBox
+    Friend WithEvents TextBox26 As TextBox
+    Friend WithEvents Label32 As Label
+    Friend WithEvents Label33 As Label
+    Friend WithEvents Panel3 As Panel
+    Friend WithEvents Label29 As Label
+    Friend WithEvents TextBox31 As TextBox
+    Friend WithEvents TextBox30 As TextBox
+    Friend WithEvents TextBox29 As TextBox
+    Friend WithEvents TextBox28 As TextBox
+    Friend WithEvents TextBox27 As TextBox
+    Friend WithEvents TextBox25 As TextBox
+    Friend WithEvents TextBox24 As TextBox
+    Friend WithEvents TextBox22 As TextBox
+    Friend WithEvents TextBox23 As TextBox
+    Friend WithEvents TextBox32 As TextBox
+    Friend WithEvents Button11 As Button
+    Friend WithEvents Button3 As Button
+    Friend WithEvents Button12 As Button
+    Friend WithEvents Button13 As Button
+    Friend WithEvents Panel4 As Panel
+    Friend WithEvents ToolTip1 As ToolTip
+    Friend WithEvents Button1 As Button
+    Friend WithEvents Panel5 As Panel
+    Friend WithEvents Button15 As Button
+    Friend WithEvents Button14 As Button
+    Friend WithEvents Button16 As Button
+End Class

@@ -1,0 +1,53 @@
+Partial Class Form15
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Button8 As Button
+    Friend WithEvents Label30 As Label
+    Friend WithEvents TextBox36 As TextBox
+    Friend WithEvents TextBox37 As TextBox
+    Friend WithEvents TextBox38 As TextBox
+    Friend WithEvents Label17 As Label
+    Friend WithEvents TextBox35 As TextBox
+    Friend WithEvents TextBox34 As TextBox
+    Friend WithEvents TextBox33 As TextBox
+    Friend WithEvents Panel6 As Panel
+    Friend WithEvents TextBox39 As TextBox
+    Friend WithEvents Button17 As Button
+    Friend WithEvents Label31 As Label
+    Friend WithEvents RadioButton1 As RadioButton
+    Friend WithEvents RadioButton2 As RadioButton
+    Friend WithEvents Panel7 As Panel
+    Friend WithEvents Label34 As Label
+    Friend WithEvents Label35 As Label
+    Friend WithEvents Label36 As Label
+    Friend WithEvents TextBox40 As TextBox
+    Friend WithEvents TextBox41 As TextBox
+    Friend WithEvents Button18 As Button
+    Friend WithEvents Button19 As Button
+    Friend WithEvents Label37 As Label
+    Friend WithEvents Label38 As Label
+    Friend WithEvents TextBox42 As TextBox
+    Friend WithEvents TextBox43 As TextBox
+    Friend WithEvents Label39 As Label
+    Friend WithEvents Label40 As Label
+    Friend WithEvents TextBox44 As TextBox
+    Friend WithEvents TextBox45 As TextBox
+    Friend WithEvents CheckBox4 As CheckBox
+    Friend WithEvents Label41 As Label
+    Friend WithEvents Label42 As Label
+    Friend WithEvents TextBox46 As TextBox
+    Friend WithEvents TextBox47 As TextBox
+    Friend WithEvents TextBox48 As TextBox
+    Friend WithEvents TextBox49 As TextBox
+    Friend WithEvents TextBox50 As TextBox
+    Friend WithEvents Label43 As Label
+    Friend WithEvents Button20 As Button
+    Friend WithEvents Label44 As Label
+    Friend WithEvents ComboBox3 As ComboBox
+    Friend WithEvents Label45 As Label
+    Friend WithEvents ComboBox4 As ComboBox
+    Friend WithEvents CheckBox5 As CheckBox
+    Friend WithEvents Button21 As Button
+    Friend WithEvents CheckBox6 As CheckBox
+    Friend WithEvents Button22 As Button
+End Class
