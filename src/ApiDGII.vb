@@ -119,7 +119,7 @@ Module ApiDGII
             ' This sets the protocol for the whole process, not just this request.
             Net.ServicePointManager.SecurityProtocol = Net.SecurityProtocolType.Tls12
             Dim req As Net.WebRequest
-            req = Net.WebRequest.Create("https://api.indexa.do/api/rnc/rnc?rnc=" & RNC_F)
+            req = Net.WebRequest.Create(My.Settings.UrlConsultaRNC & RNC_F)
             req.Headers.Add("x-access-token: " & Llave)
             req.Credentials = Net.CredentialCache.DefaultCredentials
             HttpWebResponse_E = req.GetResponse()

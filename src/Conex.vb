@@ -204,6 +204,7 @@ Module Conex
     End Sub
     Public Sub GuardarTablaEnTxT(ByRef DataTable As DataTable)
         Try
+            If DataTable.Rows.Count = 0 Then File.Delete(Dir_ConexApp) : CrearDirectorioConexiones()
             If DataTable.Rows.Count > 0 Then
                 Using writer As StreamWriter = New StreamWriter(Dir_ConexApp)
                     For Column As Integer = 0 To DataTable.Columns.Count - 2
@@ -283,7 +284,7 @@ Module Conex
                     If j <= Dt.Columns.Count - 1 Then
                         EachRow(j) = Encriptacion.Desencriptar(FileRows(i).Split("|"c)(j))
                     Else
-                        Throw New Exception("El número de columnas en fila " & i + 0 & "es mayor que la cantidad de columnas en el encabezado.")
+                        Throw New Exception("El número de columnas en fila " & i & " es mayor que la cantidad de columnas en el encabezado.")
                     End If
                 Next
                 Dt.Rows.Add(EachRow)

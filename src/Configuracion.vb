@@ -31,7 +31,7 @@ END;"
         Try
             cmd.ExecuteNonQuery()
         Catch ex As Exception
-            MessageBox.Show(ex.Message, "Error al Crear Tabla Despacho", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error al Crear Tabla TALNORIOConfig", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             If cnn.State = ConnectionState.Open Then
                 cnn.Close()

@@ -200,4 +200,32 @@ EXEC (@QUERY)"
             End Try
         End If
     End Sub
+
+    ''' <summary>El código del correlativo: prefijo "P" y valor 42 con largo 6 dan "P000042".</summary>
+    Public Function CadeCorrel(ByVal Prefijo_F As String, ByVal ValueInt_F As String, ByVal LenCorrel_F As String) As String
+        Return Prefijo_F & CStr(Val(ValueInt_F)).PadLeft(CInt(Val(LenCorrel_F)), "0"c)
+    End Function
+
+    ''' <summary>
+    ''' Desde Codigo_F, el primer código que no usa ningún producto (EsServ_F "0") o servicio, como
+    ''' "código|valor siguiente", el valor que el correlativo guarda al crear el ítem.
+    ''' </summary>
+    Public Function VerCodigoDispon(ByVal EsServ_F As String, ByVal Codigo_F As String, ByVal Prefijo_F As String, ByVal ValueInt_F As String, ByVal LenCorrel_F As String) As String
+        Dim Valor As Long = Val(ValueInt_F)
+        Try
+            Conexion()
+            Dim cmd As New SqlCommand(If(EsServ_F = "0", "SELECT COUNT(*) FROM SAPROD WHERE CodProd=@Cod", "SELECT COUNT(*) FROM SASERV WHERE CodServ=@Cod"), cnn)
+            cmd.Parameters.AddWithValue("@Cod", Codigo_F)
+            Do While CInt(cmd.ExecuteScalar) > 0
+                Valor += 1
+                Codigo_F = CadeCorrel(Prefijo_F, Valor, LenCorrel_F)
+                cmd.Parameters("@Cod").Value = Codigo_F
+            Loop
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error al buscar codigo disponible", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
+        End Try
+        Return Codigo_F & "|" & (Valor + 1)
+    End Function
 End Module

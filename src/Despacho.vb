@@ -8,6 +8,7 @@ Module Despacho
     Public CodOper, DesOper As String
     Public ComentIdDesp, Comentarios, ComentariosI, FechaE, FechaD, EstatDesp, IdDesp, IdDespFac, IdDespFacItem, Estatus, Estat_Busq As String
     Public Descripcion, Descrip1, Descrip2, Descrip3 As String
+    Public VerPantalla, EnvEmail As Integer
 
     'CREACION DE TABLAS
     Public Sub CrearTablaDespacho()
@@ -411,6 +412,7 @@ Module Despacho
         Sql_Fil4 = ""
         If TipoDoc_F <> "" Then Sql_Fil1 = "AND A.TipoDoc=@TipoDoc "
         If NumeroF_F <> "" Then Sql_Fil2 = "AND A.NumeroF=@NumeroF "
+        If TipoFac_F <> "" Then Sql_Fil2 &= "AND A.TipoFac=@TipoFac "
         If NumeroD_F <> "" Then Sql_Fil3 = "AND A.NumeroD =@NumeroD "
         If Filtro_F <> "" Then Sql_Fil4 = "AND (A.CodItem LIKE @Filtro + '%' OR A.Descrip LIKE @Filtro + '%')  "
         Try
@@ -430,6 +432,7 @@ Module Despacho
             cmd.Connection = cnn
             If TipoDoc_F <> "" Then cmd.Parameters.AddWithValue("@TipoDoc", TipoDoc_F)
             If NumeroF_F <> "" Then cmd.Parameters.AddWithValue("@NumeroF", NumeroF_F)
+            If TipoFac_F <> "" Then cmd.Parameters.AddWithValue("@TipoFac", TipoFac_F)
             If NumeroD_F <> "" Then cmd.Parameters.AddWithValue("@NumeroD", NumeroD_F)
             If Filtro_F <> "" Then cmd.Parameters.AddWithValue("@Filtro", Filtro_F)
             If cmd.ExecuteNonQuery Then
@@ -718,9 +721,9 @@ SELECT @NUMERRORS AS ERROR, ISNULL(@IDHISTORICO, 0) AS IDHISTORICO;"
                 Label3.Refresh()
                 ImprimirReporteDespacho("Guia de carga", NombreImp, CantCopia, NumeroD_F, TipoDoc_F, Label3)
                 Label3.Refresh()
+                Label3.Text = "Registros insertados con exito..."
             End If
             Label3.Refresh()
-            Label3.Text = "Registros insertados con exito..."
             Label3.Refresh()
             Boton1.Visible = True
             Boton1.Focus()
@@ -961,9 +964,9 @@ SELECT @NUMERRORS AS ERROR, ISNULL(@NumeroD,'') AS NUMEROD, ISNULL(@NroIDDESP, 0
                 Label3.Refresh()
                 ImprimirReporteDespacho("Guia de carga", NombreImp, CantCopia, ControlZ.NumeroD, TipoDoc_F, Label3)
                 Label3.Refresh()
+                Label3.Text = "Información guardada con exito"
             End If
             Label3.Refresh()
-            Label3.Text = "Información guardada con exito"
             Label3.Refresh()
             Boton1.Visible = True
             Boton1.Focus()
@@ -1056,11 +1059,12 @@ SELECT @NUMERRORS AS ERROR, ISNULL(@NumeroD,'') AS NUMEROD, ISNULL(@NroIDDESP, 0
         End If
     End Sub
 
-    Public Sub InsertarDespachoFac(ByRef Estatus_F As String, ByVal TipoDoc_F As String, ByVal DataGridViewI As DataGridView, ByVal DataGridViewF As DataGridView, ByVal Panel As Panel, ByVal ProgresBar As ProgressBar, ByVal Label1 As Label, ByVal Label2 As Label, ByVal Label3 As Label, ByVal Boton1 As Button, ByVal Boton2 As Button)
+    Public Function InsertarDespachoFac(ByRef Estatus_F As String, ByVal TipoDoc_F As String, ByVal DataGridViewI As DataGridView, ByVal DataGridViewF As DataGridView, ByVal Panel As Panel, ByVal ProgresBar As ProgressBar, ByVal Label1 As Label, ByVal Label2 As Label, ByVal Label3 As Label, ByVal Boton1 As Button, ByVal Boton2 As Button) As Boolean
         Panel.Visible = True
         Label1.Text = ""
         Label2.Text = ""
         Label3.Text = ""
+        Label3.Visible = True
         Panel.Refresh()
         Label1.Refresh()
         Label2.Refresh()
@@ -1326,9 +1330,10 @@ SELECT @NUMERRORS AS ERROR, ISNULL(@NumeroD,'') AS NumeroD,ISNULL(@TipoDoc,'') A
                 Label3.Refresh()
                 ImprimirReporteDespacho("Entrega Parcial", NombreImp, CantCopia, ControlZ.NumeroD, ControlZ.TipoDoc, Label3)
                 Label3.Refresh()
+                Label3.Text = "Registros insertados con exito..."
+                InsertarDespachoFac = True
             End If
             Label3.Refresh()
-            Label3.Text = "Registros insertados con exito..."
             Label3.Visible = False
             Boton1.Visible = True
             Boton1.Focus()
@@ -1342,6 +1347,6 @@ SELECT @NUMERRORS AS ERROR, ISNULL(@NumeroD,'') AS NumeroD,ISNULL(@TipoDoc,'') A
         Finally
             If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
-    End Sub
+    End Function
 
 End Module

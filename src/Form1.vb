@@ -288,6 +288,7 @@ Public Class Form1
         Else
             Form2.ShowDialog()
             Form2.Close()
+            If ConxSQL <> "" AndAlso ConexionPrueba() Then VerEmpresasActivas()
             TextBox1.Focus()
         End If
     End Sub

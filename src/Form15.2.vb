@@ -189,9 +189,9 @@ Partial Public Class Form15
         nRe("Descrip") = "Servicios"
         DTTS.Rows.Add(nRe)
 
-        ComboBox1.DataSource = DTTS
         ComboBox1.ValueMember = "EsServ"
         ComboBox1.DisplayMember = "Descrip"
+        ComboBox1.DataSource = DTTS
 
     End Sub
 

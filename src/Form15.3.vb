@@ -150,9 +150,9 @@ Partial Public Class Form15
             If RadioButton1.Checked Then
                 ' With RadioButton1 checked, the reference price includes tax: 100 at 16% and rate
                 ' 40 gives 116 / 40 = 2.90.
-                TB_Mon_R.Text = Format((PrecioF * (1 + (MontImp / 100))) / TasaRef, "##,##0.00##")
+                TB_Mon_R.Text = Format((PrecioF * (1 + (MontImp / 100))) / TasaRef, "####0.00##")
             Else
-                TB_Mon_R.Text = Format((PrecioF) / TasaRef, "##,##0.00##")
+                TB_Mon_R.Text = Format((PrecioF) / TasaRef, "####0.00##")
             End If
             PrecioF_R = TB_Mon_R.Text
 
@@ -415,19 +415,19 @@ Partial Public Class Form15
         TextBox46.Text = Replace(TextBox46.Text, ".", ",")
     End Sub
     Private Sub TextBox48_LostFocus(sender As Object, e As EventArgs) Handles TextBox48.LostFocus
-        CostoMonedRef(TextBox48, CostAct_I, TextBox2)
+        CostoMonedRef(TextBox48, CostActI_I, TextBox2)
     End Sub
 
     Private Sub TextBox49_LostFocus(sender As Object, e As EventArgs) Handles TextBox49.LostFocus
         ' TextBox3 is the cost that TextBoxUtilidad reads, so the prices are recalculated only
         ' after this conversion.
-        CostoMonedRef(TextBox49, CostPro_I, TextBox3)
+        CostoMonedRef(TextBox49, CostProI_I, TextBox3)
         Utilidad()
 
     End Sub
 
     Private Sub TextBox50_LostFocus(sender As Object, e As EventArgs) Handles TextBox50.LostFocus
-        CostoMonedRef(TextBox50, CostAnt_I, TextBox4)
+        CostoMonedRef(TextBox50, CostAntI_I, TextBox4)
     End Sub
 
 End Class

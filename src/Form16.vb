@@ -330,8 +330,8 @@ Public Class Form16
         EsCompuesto = ""
         EsServ = ComboBox1.SelectedValue.ToString
         ' The pick comes back in Seleccion as "code|description|EsEmpaque", so index 2 must exist.
-        Maestros_Form.ShowDialog()
-        Maestros_Form.Close()
+        Form8.ShowDialog()
+        Form8.Close()
         If Seleccion <> "" Then
             Dim SelecionTemp = Split(Seleccion, "|")
 
@@ -413,16 +413,16 @@ Public Class Form16
     End Sub
 
 
-    Private Sub Label3_MouseDown(sender As Object, e As MouseEventArgs)
+    Private Sub Label3_MouseDown(sender As Object, e As MouseEventArgs) Handles Label3.MouseDown
         ex = e.X
         ey = e.Y
         Arrastre = True
     End Sub
-    Private Sub Label3_MouseUp(sender As Object, e As MouseEventArgs)
+    Private Sub Label3_MouseUp(sender As Object, e As MouseEventArgs) Handles Label3.MouseUp
         Arrastre = False
     End Sub
 
-    Private Sub Label3_MouseMove(sender As Object, e As MouseEventArgs)
+    Private Sub Label3_MouseMove(sender As Object, e As MouseEventArgs) Handles Label3.MouseMove
         If Arrastre Then
             Location = PointToScreen(New Point(MousePosition.X - Location.X - ex, MousePosition.Y - Location.Y - ey))
         End If

@@ -24,10 +24,10 @@ Public Class Form38
         End If
         CheckBox1.Checked = EsUsua
         If DT.Rows.Count > 0 Then
-            TextBox1.Text = DT(0)("CodPlan").ToString
-            TextBox2.Text = DT(0)("Descrip").ToString
-            TextBox4.Text = DT(0)("CodUbic").ToString
-            TextBox5.Text = DT(0)("CodInst").ToString
+            TextBox1.Text = DT.Rows(0)("CodPlan").ToString
+            TextBox2.Text = DT.Rows(0)("Descrip").ToString
+            TextBox4.Text = DT.Rows(0)("CodUbic").ToString
+            TextBox5.Text = DT.Rows(0)("CodInst").ToString
             Label5.Text = VerCampoDepositos(TextBox4.Text, "Descrip")
             Label6.Text = VerCampoInstancia(TextBox5.Text, "Descrip")
         End If

@@ -31,7 +31,7 @@ Public Class Form42
 
         If System.IO.File.Exists(Archivo) Then System.IO.File.Delete(Archivo)
 
-        My.Computer.Network.DownloadFile("https://www.dgii.gov.do/app/WebApps/Consultas/RNC/DGII_RNC.zip", Archivo)
+        My.Computer.Network.DownloadFile(My.Settings.UrlArchivoRNC, Archivo)
 
         Using MiZip As ZipArchive = ZipFile.OpenRead(Archivo)
             For Each Entrada As ZipArchiveEntry In MiZip.Entries
@@ -56,7 +56,7 @@ Public Class Form42
             ' This setting is process-wide and limits every later connection to TLS 1.2.
             ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
 
-            Dim url As New Uri("https://www.dgii.gov.do/app/WebApps/Consultas/RNC/DGII_RNC.zip")
+            Dim url As New Uri(My.Settings.UrlArchivoRNC)
             Dim Archivo As String = "C:\SOLDANEX\DGII_RNC.zip"
             Dim ArchivoDestino As String = ApiDGII.RutaArchRNC
 
@@ -67,6 +67,7 @@ Public Class Form42
             Req.Method = "GET"
 
             If System.IO.File.Exists(Archivo) Then System.IO.File.Delete(Archivo)
+            My.Computer.FileSystem.CreateDirectory("C:\DMX")
 
             Using Resp As HttpWebResponse = Req.GetResponse()
                 Using FlujoEntrada As Stream = Resp.GetResponseStream()

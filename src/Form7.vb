@@ -20,6 +20,7 @@ Public Class Form7
         PictureBox1.Image = ImagEmp
 
         CargarCampoImagen()
+        AddHandler Label5.DoubleClick, Sub() ReporteDocVenta(DataFac)
 
         Limpiar()
 
@@ -289,7 +290,7 @@ Public Class Form7
                 e.KeyChar = ","
             End If
 
-            If Char.IsNumber(key) Or key = ChrW(8) Or (key = "." And Not txtNum.Text.Contains(".")) Then
+            If Char.IsNumber(key) Or key = ChrW(8) Or (key = "." And Not txtNum.Text.Contains(",")) Then
                 e.Handled = False
             ElseIf Char.IsNumber(key) Or key = ChrW(8) Or (key = "," And Not txtNum.Text.Contains(",")) Then
                 e.Handled = False 'Hay que permitir que teclee la coma
@@ -355,8 +356,6 @@ Public Class Form7
             ' It is updated wherever Cant changes.
             DataItem.Rows(Row).Cells("CantEnt").Value = DecCantEF + DataItem.Rows(Row).Cells("Cant").Value
         End If
-
-        ActStyleDataG(DataItem)
 
     End Sub
 
@@ -537,18 +536,19 @@ Public Class Form7
                         NumeroN = NumeroF
                         Dim codEntre As String = "RC"
 
-                        InsertarDespachoFac(codEntre, "E", DataItem, DataFac, Panel5, ProgressBar1, Etiq1, Etiq2, Etiq3, Btn1, Btn2)
+                        If InsertarDespachoFac(codEntre, "E", DataItem, DataFac, Panel5, ProgressBar1, Etiq1, Etiq2, Etiq3, Btn1, Btn2) Then
 
-                        ' RegistroAudi reads Resultado, so it is set first.
-                        Resultado = "Actualización de entregas de productos "
-                        RegistroAudi()
+                            ' RegistroAudi reads Resultado, so it is set first.
+                            Resultado = "Actualización de entregas de productos "
+                            RegistroAudi()
 
-                        ' Clearing the box triggers Limpiar through TextChanged, and FiltrarDoc
-                        ' with empty text clears again, leaving the screen ready for the next
-                        ' document.
-                        TextBox1.Text = ""
-                        FiltrarDoc()
-                        TextBox1.Focus()
+                            ' Clearing the box triggers Limpiar through TextChanged, and FiltrarDoc
+                            ' with empty text clears again, leaving the screen ready for the next
+                            ' document.
+                            TextBox1.Text = ""
+                            FiltrarDoc()
+                            TextBox1.Focus()
+                        End If
                     Else
                         Exit Sub
                     End If

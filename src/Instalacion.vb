@@ -69,7 +69,7 @@ Module Instalacion
             Ventas.BorrarTriggerFechaV_SAFACT()
             Ventas.BorrarTriggerPeso_SAITEMFAC()
             Ventas.BorrarSP_Existencias()
-            Correlativos.BorrarSP_SOLDANEX_PROXCORREL()
+            Correlativos.BorrarSP_DMX_PROXCORREL()
             ProgressBar.Value = 40
             Porcentaje = CLng(ProgressBar.Value * 100 / ProgressBar.Maximum) & " %"
             Label.Text = "Creando Vistas " & Porcentaje
@@ -86,7 +86,7 @@ Module Instalacion
             Ventas.CrearTriggerFechaV_SAFACT()
             Ventas.CrearTriggerPeso_SAITEMFAC()
             Ventas.CrearSP_Existencias()
-            Correlativos.CrearSP_SOLDANEX_PROXCORREL()
+            Correlativos.CrearSP_DMX_PROXCORREL()
             ProgressBar.Value = 45
             Porcentaje = CLng(ProgressBar.Value * 100 / ProgressBar.Maximum) & " %"
             Label.Text = "Creando Reportes " & Porcentaje

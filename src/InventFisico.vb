@@ -593,29 +593,29 @@ DELETE FROM SAITEMOPI WHERE TipoOpi=@TipoOpi AND NumeroD IN(" & NumerosD & ");"
                             SQL1 = SQL1 & "
         UPDATE SAEPRD WITH (ROWLOCK) SET CntCargos=CntCargos+" & CANTIDAD & ",MtoCargos=MtoCargos+" & TOTALITEM & " WHERE (CodProd='" & CODPROD & "') AND (Periodo=@PERIODO)
         SET @NUMERRORS=@NUMERRORS+@@ERROR
-        EXEC SP_SOLDANEX_ACT_EXISTENCIAS '" & CodSucu_F & "','" & CODPROD & "','" & CODUBIC_I & "'," & CANTIDAD & "," & ESUNID & ",@FECHACORTA
-        SET @NUMERRORS=@NUMERRORS+@@ERROR
-        UPDATE SAPROD WITH (ROWLOCK) SET CostPro=CASE WHEN 0=" & ESUNID & " AND Existen+" & CANTIDAD & ">0 THEN ((CostPro*Existen)+(" & COSTO & "))/(Existen+" & CANTIDAD & ") 
+        UPDATE SAPROD WITH (ROWLOCK) SET CostPro=CASE WHEN 0=" & ESUNID & " AND Existen+" & CANTIDAD & ">0 THEN ((CostPro*Existen)+(" & COSTO & "*" & CANTIDAD & "))/(Existen+" & CANTIDAD & ") 
                                                       WHEN 1=" & ESUNID & " AND CantEmpaq>0 AND (Existen*CantEmpaq+ExUnidad)+" & CANTIDAD & ">0 THEN (((CostPro/CantEmpaq)*(Existen*CantEmpaq+ExUnidad))+(" & COSTO & "))/((Existen*CantEmpaq+ExUnidad)+" & CANTIDAD & ")*CantEmpaq 
                                                       ELSE " & COSTO & " END WHERE CodProd='" & CODPROD & "'
+        SET @NUMERRORS=@NUMERRORS+@@ERROR
+        EXEC SP_DMX_ACT_EXISTENCIAS '" & CodSucu_F & "','" & CODPROD & "','" & CODUBIC_I & "'," & CANTIDAD & "," & ESUNID & ",@FECHACORTA
         SET @NUMERRORS=@NUMERRORS+@@ERROR"
                         ElseIf TipoOpi = "P" Then
                             SQL1 = SQL1 & "
         SET @Signo=-1
         UPDATE SAEPRD WITH (ROWLOCK) SET CntDescarg=CntDescarg+-" & CANTIDAD & ",MtoDescarg=MtoDescarg+-" & TOTALITEM & " WHERE (CodProd='" & CODPROD & "') AND (Periodo=@PERIODO)
         SET @NUMERRORS=@NUMERRORS+@@ERROR
-        EXEC SP_SOLDANEX_ACT_EXISTENCIAS '" & CodSucu_F & "','" & CODPROD & "','" & CODUBIC_I & "',-" & CANTIDAD & "," & ESUNID & ",@FECHACORTA
+        EXEC SP_DMX_ACT_EXISTENCIAS '" & CodSucu_F & "','" & CODPROD & "','" & CODUBIC_I & "',-" & CANTIDAD & "," & ESUNID & ",@FECHACORTA
         SET @NUMERRORS=@NUMERRORS+@@ERROR"
                         End If
                     ElseIf TipoOpi = "N" Then
                         SQL1 = "
         SELECT @EXISTANT=Existen, @EXISTANTUND=ExUnidad FROM SAEXIS WITH (NOLOCK) WHERE CodSucu='" & CodSucu_F & "' AND CodProd='" & CODPROD & "' AND CodUbic='" & CODUBIC_I & "';
         SET @NUMERRORS=@NUMERRORS+@@ERROR
-        EXEC SP_SOLDANEX_ACT_EXISTENCIAS '" & CodSucu_F & "','" & CODPROD & "','" & CODUBIC_I & "',-" & CANTIDAD & "," & ESUNID & ",@FECHACORTA
+        EXEC SP_DMX_ACT_EXISTENCIAS '" & CodSucu_F & "','" & CODPROD & "','" & CODUBIC_I & "',-" & CANTIDAD & "," & ESUNID & ",@FECHACORTA
         SET @NUMERRORS=@NUMERRORS+@@ERROR
         SELECT @EXISTANT2=Existen, @EXISTANTUND2=ExUnidad FROM SAEXIS WITH (NOLOCK) WHERE CodSucu='" & CodSucu_F & "' AND CodProd='" & CODPROD & "' AND CodUbic='" & CODUBIC2_I & "';
         SET @NUMERRORS=@NUMERRORS+@@ERROR
-        EXEC SP_SOLDANEX_ACT_EXISTENCIAS '" & CodSucu_F & "','" & CODPROD & "','" & CODUBIC2_I & "'," & CANTIDAD & "," & ESUNID & ",@FECHACORTA
+        EXEC SP_DMX_ACT_EXISTENCIAS '" & CodSucu_F & "','" & CODPROD & "','" & CODUBIC2_I & "'," & CANTIDAD & "," & ESUNID & ",@FECHACORTA
         SET @NUMERRORS=@NUMERRORS+@@ERROR"
                     ElseIf TipoOpi = "Q" Then
                         SQL1 = "
@@ -701,7 +701,7 @@ SET DATEFORMAT YMD
  SET @FECHACORTA=(SELECT FORMAT(GETDATE(),'yyyy-MM-dd'))
  SELECT TOP 1 @CODSUCU=CodSucu, @PERIODO=MesCurso FROM SACONF WITH (NOLOCK)
 
-EXEC SP_SOLDANEX_PROXCORREL @CODSUCU,'" & RETORNAFNC & "',@NUMEROD OUTPUT;
+EXEC SP_DMX_PROXCORREL @CODSUCU,'" & RETORNAFNC & "',@NUMEROD OUTPUT;
 ---------------------------------------------------------------------------------------------------------------------------------------------------
 IF NOT EXISTS(SELECT TOP 1 * FROM SAOPEI WITH (NOLOCK) WHERE (CodSucu=@CODSUCU) AND (TipoOpI='" & TipoOpi & "') AND (NumeroD=@NUMEROD))
     BEGIN

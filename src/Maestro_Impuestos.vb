@@ -10,9 +10,9 @@ Module Maestro_Impuestos
                                 EsDefault_F As String,
                                 Filtro_F As String) As DataTable
         Dim Where As String = ""
-        If CodTaxs_F <> "" Then Where = Where + "AND A.CodTaxs='" + CodTaxs_F + "' "
-        If EsDefault_F <> "" Then Where = Where + "AND A.EsDefault='" + EsDefault_F + "' "
-        If Filtro_F <> "" Then Where = Where + "AND A.CodTaxs LIKE'" + Filtro_F + "%' OR A.Descrip LIKE'" + Filtro_F + "%' "
+        If CodTaxs_F <> "" Then Where = Where + "AND A.CodTaxs=@CodTaxs "
+        If EsDefault_F <> "" Then Where = Where + "AND A.EsDefault=@EsDefault "
+        If Filtro_F <> "" Then Where = Where + "AND (A.CodTaxs LIKE @Filtro+'%' OR A.Descrip LIKE @Filtro+'%') "
 
         Try
             Conexion()
@@ -24,8 +24,11 @@ Module Maestro_Impuestos
 								        IIF(B1.CodTaxs=B2.CodTaxs,1,0) EsDefault 
 								        FROM SATAXES B1
 								        LEFT JOIN SACONF B2 ON B2.CodTaxs=B1.CodTaxs
-										WHERE B1.EsReten=0) A")
+										WHERE B1.EsReten=0) A WHERE (1=1) " & Where)
             cmd.Connection = cnn
+            cmd.Parameters.AddWithValue("@CodTaxs", If(CodTaxs_F, ""))
+            cmd.Parameters.AddWithValue("@EsDefault", If(EsDefault_F, ""))
+            cmd.Parameters.AddWithValue("@Filtro", If(Filtro_F, ""))
             ' ExecuteNonQuery returns -1 for a SELECT, which converts to True.
             If cmd.ExecuteNonQuery Then
                 Using Tabla As New DataTable, Adaptad As New SqlClient.SqlDataAdapter(cmd)
@@ -41,6 +44,16 @@ Module Maestro_Impuestos
             Return Nothing
         End Try
 
+    End Function
+
+    ''' <summary>
+    ''' El impuesto por defecto (SACONF.CodTaxs) como "código tasa descripción", con la tasa en el
+    ''' formato regional ("16,00"); sin impuesto por defecto, " 0,00 ".
+    ''' </summary>
+    Public Function VerImpuestoXDefecto() As String
+        Dim DT As DataTable = MostrarImpuestos("", "1", "")
+        If DT Is Nothing OrElse DT.Rows.Count = 0 Then Return " " & Format(0, "0.00") & " "
+        Return DT.Rows(0)("CodTaxs").ToString & " " & Format(DT.Rows(0)("MtoTax"), "0.00") & " " & DT.Rows(0)("Descrip").ToString
     End Function
 
 End Module

@@ -143,7 +143,7 @@ Module PerPreguntas
                  UPDATE SET Resp=@Resp,Clave=@Clave,Parametro=@Parametro
                  WHEN NOT MATCHED THEN
                  INSERT (CodUsua,CodNivl,CodMod,CodPre,Resp,Clave,EsNivl,Parametro) 
-				 VALUES (@CodUsua,@CodNivl,@CodMod,@CodPre,1,@Clave,IIF(@CodUsua='',1,0),'');"
+				 VALUES (@CodUsua,@CodNivl,@CodMod,@CodPre,@Resp,@Clave,IIF(@CodUsua='',1,0),@Parametro);"
         Dim cmd As New SqlCommand(sql, cnn)
 
         'Verificar si Pertenece a la Lista

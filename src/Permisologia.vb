@@ -447,15 +447,27 @@ IF EXISTS
                 Dim lector_defecto As SqlDataReader = comando_defecto.ExecuteReader
 
                 If lector_defecto.Read Then
-                    valor1 = lector_defecto("")
+                    valor1 = lector_defecto("CodMod")
                 End If
                 Return valor1
             End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al consultar impuesto por defecto", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
-        Finally
-            If cnn.State = ConnectionState.Open Then cnn.Close()
+        End Try
+    End Function
+
+    Function MostrarModulos() As DataTable
+        Try
+            Using CxSqlTALNORIO As New SqlConnection(ConxSQL)
+                Dim dta As New DataTable
+                Dim sda As New SqlDataAdapter("SELECT CodMod,Descrip,CodPadre FROM TALNORIOMod ORDER BY CodMod", CxSqlTALNORIO)
+                sda.Fill(dta)
+                Return dta
+            End Using
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error al mostrar modulos", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return Nothing
         End Try
     End Function
 

@@ -150,7 +150,7 @@ Public Class ReportesTip2
                         Numero = fila.Cells("NumeroD").FormattedValue
                         Tipo = fila.Cells("TipoOpi").FormattedValue
                         If Tipo = "R" Then
-                            OperInventario.BorrarDocEsperaSAOPEI(Numero, Tipo)
+                            InventFisico.BorrarSAOPEI(Tipo, Numero)
 
                         End If
 
@@ -170,7 +170,7 @@ Public Class ReportesTip2
                         If Tipo = "R" Then
 
 
-                            OperInventario.BorrarDocEsperaSAOPEI(Numero, Tipo)
+                            InventFisico.BorrarSAOPEI(Tipo, Numero)
 
                         End If
 

@@ -117,6 +117,24 @@ Namespace My
             End Get
         End Property
 
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://www.dgii.gov.do/app/WebApps/Consultas/RNC/DGII_RNC.zip")>  _
+        Public ReadOnly Property UrlArchivoRNC() As String
+            Get
+                Return CType(Me("UrlArchivoRNC"),String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://api.indexa.do/api/rnc/rnc?rnc=")>  _
+        Public ReadOnly Property UrlConsultaRNC() As String
+            Get
+                Return CType(Me("UrlConsultaRNC"),String)
+            End Get
+        End Property
+
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("")>  _

@@ -1,0 +1,20 @@
+#!/bin/sh
+# Arranca TALNORIO con lo que necesita de stubs/: el sustituto de SQL Server en 127.0.0.1:1433
+# (empresa EMPRESADEMO, usuario sa, clave Demo2026), el servidor SMTP local (aiosmtpd en
+# 127.0.0.1:2525) y el sustituto de los servicios DGII; el programa corre en la pantalla actual, o
+# en Xvfb si no hay ninguna. Los datos y las rutas C:\... del programa quedan en $TALNORIO_DATOS.
+set -e
+raiz=$(cd "$(dirname "$0")" && pwd)
+datos=${TALNORIO_DATOS:-$HOME/talnorio}
+mkdir -p "$datos"
+dotnet build "$raiz/stubs/SqlServer" -nologo -v q
+dotnet build "$raiz/src" -nologo -v q
+trap 'kill $(jobs -p) 2>/dev/null' EXIT
+dotnet "$raiz/stubs/SqlServer/bin/Debug/net10.0/SqlServer.dll" --puerto 1433 --datos "$datos/sql" \
+    --login sa=Demo2026 --cargar EMPRESADEMO="$raiz/stubs/SqlServer/host.sql" > "$datos/sql.log" 2>&1 &
+/usr/bin/python3 -m aiosmtpd -n -l 127.0.0.1:2525 -c aiosmtpd.handlers.Mailbox "$datos/correo" &
+until grep -q Escuchando "$datos/sql.log"; do sleep 1; done
+cd "$datos"
+set -- mono "$raiz/src/bin/Debug/TALNORIO.exe"
+if [ -z "$DISPLAY" ]; then set -- xvfb-run -a -s "-screen 0 1280x900x24" "$@"; fi
+"$@"
