@@ -96,13 +96,16 @@ Partial Public Class Sesion
                     If m.Variables.TryGetValue(If(p.Nombre.StartsWith("@"), p.Nombre, "@" & p.Nombre), v) Then p.Valor = v.Valor
                 Next
             End If
-            If NivelTran > 0 OrElse Motor.EnTransaccion() Then
+            ' A transaction left open ends here: SQL Server keeps it until the pooled connection is
+            ' reset, which rolls it back; the program never carries one across batches.
+            If Motor.EnTransaccion() Then
                 Try
-                    Motor.Ejecutar("COMMIT")
+                    Motor.Ejecutar(If(NivelTran > 0, "ROLLBACK", "COMMIT"))
                 Catch
                 End Try
-                NivelTran = 0
+                If NivelTran > 0 Then Motor.RecargarCatalogos()
             End If
+            NivelTran = 0
             Return Resultados
         End SyncLock
     End Function
