@@ -24,19 +24,11 @@ Public Class PerFormPre
             R("Con Clave") = ImagenClave(R("EsClave"))
         Next
         MultiData.DataSource = DT
-        For Each Columna As String In {"CodPre", "CodMod", "CodNivl", "CodUsua", "EsClave", "EsParam"}
-            MultiData.Columns(Columna).Visible = False
-        Next
-        For Each Columna As DataGridViewColumn In MultiData.Columns
-            Columna.ReadOnly = Columna.Name <> "SI/NO" And Columna.Name <> "Parametros"
-        Next
-        MultiData.Columns("Con Clave").DefaultCellStyle.NullValue = Nothing
-        MultiData.Columns("Puede Realizar").Width = 260
         ActualizarPreNotExistsDGV()
     End Sub
 
     Private Function ImagenClave(EsClave As String) As Object
-        Return If(EsClave = "1", DevolverImagenesSQL(My.Resources.Candado), DBNull.Value)
+        Return DevolverImagenesSQL(If(EsClave = "1", My.Resources.Candado, My.Resources.CandadoA))
     End Function
 
     ''' <summary>

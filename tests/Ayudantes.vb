@@ -44,7 +44,7 @@ Friend Module Ayudantes
         Dim UI As New Thread(
             Sub()
                 Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
-                AddHandler Application.ThreadException, Sub(s, e) ErrorUI = e.Exception
+                AddHandler Application.ThreadException, Sub(s, e) If ErrorUI Is Nothing Then ErrorUI = e.Exception
                 Dim Control As New Control()
                 Control.CreateControl()
                 Dim Reloj As New System.Windows.Forms.Timer With {.Interval = 50}
@@ -105,7 +105,7 @@ Friend Module Ayudantes
                          Try
                              Accion()
                          Catch ex As Exception
-                             ErrorUI = ex
+                             If ErrorUI Is Nothing Then ErrorUI = ex
                          End Try
                      End Sub)
         If ErrorUI IsNot Nothing Then Throw New Exception("Error en la interfaz", ErrorUI)

@@ -21,10 +21,10 @@ Partial Public Class Motor
         Directory.CreateDirectory(Carpeta)
         Cn = New SqliteConnection("Data Source=:memory:")
         Cn.Open()
-        SQLitePCL.raw.sqlite3_limit(Cn.Handle, SQLitePCL.raw.SQLITE_LIMIT_ATTACHED, 125)
         RegistrarFunciones()
-        For Each archivo In Directory.GetFiles(Carpeta, "*.sqlite").OrderBy(Function(x) x)
-            Adjuntar(Path.GetFileNameWithoutExtension(archivo))
+        For Each archivo In Directory.GetFiles(Carpeta, "*.sqlite")
+            Dim n = Path.GetFileNameWithoutExtension(archivo)
+            Bases(n) = n
         Next
         If Not Bases.ContainsKey("master") Then CrearBase("master")
     End Sub
@@ -49,7 +49,34 @@ Partial Public Class Motor
         Return If(Bases.TryGetValue(bd, n), n, bd)
     End Function
 
+    ' SQLite attaches at most 10 files at once: the least recently used one makes room.
+    Private ReadOnly Adjuntadas As New List(Of String)
+
+    Friend EnFuncion As Boolean   ' inside a registered function: SQLite is mid-statement
+
+    Friend Function Adjuntada(bd As String) As Boolean
+        Return Adjuntadas.Any(Function(x) x.Equals(NombreBase(bd), StringComparison.OrdinalIgnoreCase))
+    End Function
+
+    Friend Sub Asegurar(bd As String)
+        Dim nombre = NombreBase(bd)
+        Dim i = Adjuntadas.FindIndex(Function(x) x.Equals(nombre, StringComparison.OrdinalIgnoreCase))
+        If i >= 0 Then
+            Adjuntadas.RemoveAt(i)
+            Adjuntadas.Add(nombre)
+            Return
+        End If
+        If Not Bases.ContainsKey(nombre) Then Return
+        If Adjuntadas.Count >= 10 Then
+            If EnTransaccion() Then Throw New ErrorTsql(50000, "Too many databases in use within one transaction.")
+            Ejecutar("DETACH DATABASE " & Q(Adjuntadas(0)))
+            Adjuntadas.RemoveAt(0)
+        End If
+        Adjuntar(nombre)
+    End Sub
+
     Private Sub Adjuntar(nombre As String)
+        Adjuntadas.Add(nombre)
         Using cmd = Cn.CreateCommand()
             cmd.CommandText = "ATTACH DATABASE $f AS " & Q(nombre)
             cmd.Parameters.AddWithValue("$f", Path.Combine(Carpeta, nombre & ".sqlite"))
@@ -62,7 +89,8 @@ Partial Public Class Motor
     End Sub
 
     Friend Sub CrearBase(nombre As String)
-        Adjuntar(nombre)
+        Bases(nombre) = nombre
+        Asegurar(nombre)
     End Sub
 
     Friend Function EnTransaccion() As Boolean

@@ -71,8 +71,10 @@ Partial Public Class Motor
 
     Friend Function Catalogo(bd As String) As CatalogoBD
         Dim c As CatalogoBD = Nothing
-        If Catalogos.TryGetValue(bd, c) Then Return c
         If Not Bases.ContainsKey(bd) Then Return Nothing
+        If Not EnFuncion Then Asegurar(bd)
+        If Catalogos.TryGetValue(bd, c) Then Return c
+        If Not Adjuntada(bd) Then Return New CatalogoBD With {.Nombre = NombreBase(bd)}
         c = New CatalogoBD With {.Nombre = NombreBase(bd)}
         Dim s = Q(c.Nombre)
         Using cmd = Cn.CreateCommand()
@@ -174,6 +176,7 @@ Partial Public Class Motor
 
     ' The system views the program reads, as SQLite text over the catalog of database bd.
     Friend Function VistaSistema(bd As String, esquema As String, nombre As String, ByRef columnas As List(Of ColInfo)) As String
+        Asegurar(bd)
         Dim s = Q(bd)
         Dim lit = LiteralSqlite(bd)
         Dim n = nombre.ToLowerInvariant()

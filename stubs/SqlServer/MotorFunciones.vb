@@ -13,6 +13,8 @@ Partial Public Class Motor
     Private Sub F(nombre As String, fn As Func(Of Object(), Object), Optional deterministica As Boolean = True)
         Cn.CreateFunction(Of Object)(nombre,
             Function(args As Object())
+                Dim antes = EnFuncion
+                EnFuncion = True
                 Try
                     Dim r = fn(args)
                     Return If(r, DBNull.Value)
@@ -25,6 +27,8 @@ Partial Public Class Motor
                 Catch ex As OverflowException
                     ErrorPendiente = New ErrorTsql(8115, "Arithmetic overflow error converting expression to data type numeric.")
                     Throw
+                Finally
+                    EnFuncion = antes
                 End Try
             End Function, deterministica)
     End Sub

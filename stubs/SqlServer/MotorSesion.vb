@@ -211,7 +211,10 @@ Partial Public Class Sesion
                     Return Flujo.Continuar
                 Case TypeOf st Is ReturnStatement
                     Dim r = CType(st, ReturnStatement)
-                    If r.Expression IsNot Nothing Then Marco.Retorno = CInt(Evaluar(r.Expression, TipoSql.Entero))
+                    If r.Expression IsNot Nothing Then
+                        Dim v = Evaluar(r.Expression, TipoSql.Entero)
+                        Marco.Retorno = If(EsNulo(v), 0, CInt(v))
+                    End If
                     Return Flujo.Retornar
                 Case TypeOf st Is ExecuteStatement
                     EjecutarExec(CType(st, ExecuteStatement).ExecuteSpecification)
@@ -301,6 +304,7 @@ Partial Public Class Sesion
     ' ---------------------------------------------------------------- statements
 
     Private Sub ConPuntoGuardado(accion As Action)
+        If Not Motor.EnTransaccion() Then Motor.Asegurar(BdActual)
         Dim n = "sp" & Motor.NuevoNumero()
         Motor.Ejecutar("SAVEPOINT " & n)
         Try
@@ -407,6 +411,7 @@ Partial Public Class Sesion
                 Dim n = CType(st, UseStatement).DatabaseName.Value
                 If Not Motor.Bases.ContainsKey(n) Then Throw New ErrorTsql(911, "Database '" & n & "' does not exist. Make sure that the name is entered correctly.", True)
                 bdSesion = Motor.NombreBase(n) : BdActual = bdSesion
+                Motor.Catalogo(bdSesion)
                 Agregar(New Resultado With {.Tipo = TipoResultado.CambioBaseDatos, .BaseDatos = bdSesion})
                 Agregar(New Resultado With {.Tipo = TipoResultado.Mensaje, .Numero = 5701, .Severidad = 0, .Estado = 2, .Mensaje = "Changed database context to '" & bdSesion & "'."})
             Case TypeOf st Is CreateDatabaseStatement

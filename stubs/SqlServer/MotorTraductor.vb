@@ -789,6 +789,7 @@ Friend Class Traductor
         Dim P = Function(i As Integer) TraducirExpr(ps(i), a)
         Dim Lista = Function(desde As Integer) String.Join(", ", Enumerable.Range(desde, ps.Count - desde).Select(Function(i) P(i).Sql))
         Dim Txt = TipoSql.Texto(8000)
+        If nombre.StartsWith("OBJECT_") OrElse nombre = "IDENT_CURRENT" Then M.Catalogo(Bd)
         Select Case nombre
             Case "ISNULL"
                 Dim x = P(0), y = P(1)

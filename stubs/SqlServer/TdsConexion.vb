@@ -31,17 +31,24 @@ Public Class TdsConexion
                 Dim datos = LeerMensaje(tipo, estado)
                 If datos Is Nothing Then Exit Do
                 If (estado And &H18) <> 0 AndAlso sesion IsNot Nothing Then Reiniciar()
-                Select Case tipo
-                    Case 18 : Prelogin()
-                    Case 16 : If Not Login(datos) Then Exit Do
-                    Case 1 : Lote(datos)
-                    Case 3 : Rpc(datos)
-                    Case 14 : PeticionTransaccion(datos)
-                    Case 6
-                        Dim s As New TdsSalida
-                        s.Done(&HFD, &H20, 0, 0)
-                        Enviar(s.Cerrar())
-                End Select
+                Try
+                    Select Case tipo
+                        Case 18 : Prelogin()
+                        Case 16 : If Not Login(datos) Then Exit Do
+                        Case 1 : Lote(datos)
+                        Case 3 : Rpc(datos)
+                        Case 14 : PeticionTransaccion(datos)
+                        Case 6
+                            Dim s As New TdsSalida
+                            s.Done(&HFD, &H20, 0, 0)
+                            Enviar(s.Cerrar())
+                    End Select
+                Catch ex As Exception When Not TypeOf ex Is IOException AndAlso sesion IsNot Nothing
+                    ' a request this endpoint cannot read (an unsupported parameter type, ...)
+                    Dim s As New TdsSalida
+                    s.Mensaje(True, 50000, 1, 16, ex.Message, 1)
+                    Enviar(s.Cerrar())
+                End Try
             Loop
         Catch ex As IOException
         Catch ex As Exception
@@ -146,6 +153,7 @@ Public Class TdsConexion
             Return False
         End If
         sesion = motor.NuevaSesion(base)
+        base = If(sesion.BaseDatos, base)
         baseInicial = base : baseActual = base
         If paquete < 512 OrElse paquete > 32767 Then paquete = 4096
         s.EnvChange(1, base, "master")
