@@ -97,17 +97,32 @@ Friend Module Ayudantes
         Return Opciones(Math.Min(CInt(PorDefecto) \ 256, Opciones.Length - 1))
     End Function
 
-    ''' <summary>Corre el código en el hilo de interfaz y devuelve el error que dejó allí.</summary>
+    ''' <summary>
+    ''' Corre el código en el hilo de interfaz y devuelve el error que dejó allí. Si a los dos minutos
+    ''' sigue esperando (un diálogo que nadie atiende), cierra los formularios abiertos y falla.
+    ''' </summary>
     Public Sub EnUI(Accion As Action)
         Arrancar()
         ErrorUI = Nothing
-        Ancla.Invoke(Sub()
-                         Try
-                             Accion()
-                         Catch ex As Exception
-                             If ErrorUI Is Nothing Then ErrorUI = ex
-                         End Try
-                     End Sub)
+        Dim Hecho As IAsyncResult = Ancla.BeginInvoke(
+            Sub()
+                Try
+                    Accion()
+                Catch ex As Exception
+                    If ErrorUI Is Nothing Then ErrorUI = ex
+                End Try
+            End Sub)
+        If Not Hecho.AsyncWaitHandle.WaitOne(TimeSpan.FromMinutes(2)) Then
+            Dim Abiertos As String = ""
+            Ancla.Invoke(Sub()
+                             For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                 Abiertos &= F.Name & " "
+                                 F.Close()
+                             Next
+                         End Sub)
+            Hecho.AsyncWaitHandle.WaitOne(TimeSpan.FromSeconds(30))
+            Throw New TimeoutException("La interfaz quedó esperando en: " & Abiertos)
+        End If
         If ErrorUI IsNot Nothing Then Throw New Exception("Error en la interfaz", ErrorUI)
     End Sub
 

@@ -53,6 +53,7 @@ Public Class PermisosPruebas
                  End Sub)
         Assert.False(Visible)
         Assert.Equal("0", Consultar("SELECT Resp FROM TALNORIOPerMod WHERE CodUsua='' AND CodNivl=2 AND CodMod=7").Rows(0)(0).ToString)
+        Consultar("UPDATE TALNORIOPerMod SET Resp=1 WHERE CodUsua='' AND CodNivl=2 AND CodMod=7")
     End Sub
 
     <Fact>
@@ -91,6 +92,7 @@ Public Class PermisosPruebas
                  End Sub)
         Assert.True(PidioClave)
         Assert.Equal("1", Usuarios.ConAcceso)
+        Consultar("UPDATE TALNORIOPreMod SET Clave=0 WHERE CodMod=18 AND CodPre=1 DELETE TALNORIOClavMod")
     End Sub
 
     Private Function Nodo1(F As PerFormClav) As DataGridViewRow
@@ -112,6 +114,7 @@ Public Class PermisosPruebas
                      Formas.PerFormPpal.Close()
                  End Sub)
         Assert.Equal("1 ADMIN", Permisologia.MostraPerLog())
+        Permisologia.ModificarPermisosLog()
     End Sub
 
     <Fact>
