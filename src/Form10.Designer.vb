@@ -411,7 +411,6 @@ Partial Class Form10
         Me.DataItem.AllowUserToDeleteRows = False
         Me.DataItem.AllowUserToResizeRows = False
         Me.DataItem.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.DataItem.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
         Me.DataItem.BackgroundColor = System.Drawing.SystemColors.ControlLightLight
         Me.DataItem.Location = New System.Drawing.Point(12, 178)
         Me.DataItem.Name = "DataItem"

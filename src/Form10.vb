@@ -1,4 +1,3 @@
-Imports System.ComponentModel
 ''' <summary>
 ''' Toma de inventario físico (módulo 2; sus opciones son las preguntas del módulo 9). Cuenta los
 ''' productos de un depósito e instancia, de una plantilla o de documentos en espera, y guarda lo
@@ -39,6 +38,7 @@ Public Class Form10
         For Each Col As DataGridViewColumn In DataItem.Columns
             Col.Visible = Titulos.ContainsKey(Col.Name)
             If Col.Visible Then Col.HeaderText = Titulos(Col.Name)
+            Col.Width = If(Col.Name = "Descrip1" Or Col.Name = "Deposito", 250, 80)
             Col.ReadOnly = Col.Name <> "Cantidad" And Col.Name <> "CantidadU"
         Next
     End Sub
@@ -62,6 +62,10 @@ Public Class Form10
         Return If(Valor.ToString = "", 0D, CDec(Valor))
     End Function
 
+    Function Sumar(Valor1 As Object, Valor2 As Object) As String
+        Return (Num(Valor1) + Num(Valor2)).ToString("0.####")
+    End Function
+
     ''' <summary>Instancia escogida y sus descendientes, como lista "1,2,3" ("" sin instancia).</summary>
     Function ListaInstancias() As String
         If TextBox3.Text = "" Then Return ""
@@ -69,10 +73,10 @@ Public Class Form10
     End Function
 
     ''' <summary>
-    ''' Añade a la grilla los productos que aún no están (mismo producto y depósito). Con Sumar, la
+    ''' Añade a la grilla los productos que aún no están (mismo producto y depósito). Con DeDocumento, la
     ''' cantidad guardada en el documento (CantOrg, CantUOrg) se suma a la contada. Devuelve la última fila.
     ''' </summary>
-    Function AgregarFilas(Filas As IEnumerable, Sumar As Boolean) As DataRow
+    Function AgregarFilas(Filas As IEnumerable, DeDocumento As Boolean) As DataRow
         Dim Tabla As DataTable = DataItem.DataSource
         Dim Fila As DataRow = Nothing
         For Each Origen As DataRow In If(Filas, {})
@@ -83,9 +87,9 @@ Public Class Form10
             Else
                 Fila = Existe(0)
             End If
-            If Sumar Then
-                Fila("Cantidad") = (Num(Fila("Cantidad")) + Num(Origen("CantOrg"))).ToString
-                Fila("CantidadU") = (Num(Fila("CantidadU")) + Num(Origen("CantUOrg"))).ToString
+            If DeDocumento Then
+                Fila("Cantidad") = Sumar(Fila("Cantidad"), Origen("CantOrg"))
+                Fila("CantidadU") = Sumar(Fila("CantidadU"), Origen("CantUOrg"))
             End If
         Next
         Return Fila
@@ -141,7 +145,7 @@ Public Class Form10
         End If
     End Sub
 
-    Private Sub Form10_Closing(sender As Object, e As CancelEventArgs) Handles Me.Closing
+    Private Sub Form10_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Form11.Show()
     End Sub
 
@@ -159,7 +163,7 @@ Public Class Form10
         Else
             Dim Exacto() As DataRow = DT.Select("CodItem='" & CadSQL(TextBox7.Text) & "' OR Refere='" & CadSQL(TextBox7.Text) & "'")
             Dim Fila As DataRow = AgregarFilas({If(Exacto.Length > 0, Exacto(0), DT.Rows(0))}, False)
-            Fila("Cantidad") = (Num(Fila("Cantidad")) + 1).ToString
+            Fila("Cantidad") = Sumar(Fila("Cantidad"), 1)
             PosicionarFilaDG_2("CodItem", "CodUbic", Fila("CodItem"), Fila("CodUbic"), DataItem)
         End If
         TextBox7.SelectAll()

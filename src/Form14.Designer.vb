@@ -22,7 +22,6 @@ Partial Class Form14
     'No lo modifique con el editor de código.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Form14))
         Me.Panel1 = New System.Windows.Forms.Panel()
         Me.Label1 = New System.Windows.Forms.Label()
@@ -80,9 +79,6 @@ Partial Class Form14
         Me.MultiData.AllowUserToDeleteRows = False
         Me.MultiData.AllowUserToResizeRows = False
         Me.MultiData.BackgroundColor = System.Drawing.SystemColors.ControlLightLight
-        DataGridViewCellStyle1.SelectionBackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(102, Byte), Integer), CType(CType(153, Byte), Integer))
-        DataGridViewCellStyle1.SelectionForeColor = System.Drawing.SystemColors.HighlightText
-        Me.MultiData.DefaultCellStyle = DataGridViewCellStyle1
         Me.MultiData.Location = New System.Drawing.Point(8, 34)
         Me.MultiData.MultiSelect = False
         Me.MultiData.Name = "MultiData"

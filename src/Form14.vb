@@ -26,7 +26,7 @@ Public Class Form14
     Sub Elegir()
         If MultiData.CurrentRow IsNot Nothing Then
             NumeroD = MultiData.CurrentRow.Cells("NumeroD").Value.ToString
-            BotonPres = "SI"
+            BotonPres = MultiData.CurrentRow.Cells("TipoFac").Value.ToString
             Close()
         End If
     End Sub

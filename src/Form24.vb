@@ -8,7 +8,11 @@ Public Class Form24
 
     Sub FiltroMultiData()
         MultiData.DataSource = MostrarCodBarras(ProdServ.CodItem)
-        If MultiData.Columns.Contains("CodProd") Then MultiData.Columns("CodProd").Visible = False
+        If MultiData.Columns.Count > 0 Then
+            MultiData.Columns("CodProd").Visible = False
+            MultiData.Columns("CodAlte").HeaderText = "Código de Barra"
+            MultiData.Columns("CodAlte").Width = 360
+        End If
         TextBox1.Focus()
     End Sub
 

@@ -46,18 +46,18 @@ Public Class Form27
     End Function
 
     Private Sub MultiData_CurrentCellChanged(sender As Object, e As EventArgs) Handles MultiData.CurrentCellChanged
-        Dim R As DataGridViewRow = MultiData.CurrentRow
-        If R Is Nothing Then Exit Sub
+        If MultiData.CurrentRow Is Nothing Then Exit Sub
+        Dim R As DataRowView = MultiData.CurrentRow.DataBoundItem
         For N As Integer = 1 To 10
-            Controls("TextBox" & N).Text = R.Cells(Campos(N - 1)).Value.ToString
+            Controls("TextBox" & N).Text = R(Campos(N - 1)).ToString
         Next
-        RichTextBox1.Text = R.Cells("Observa").Value.ToString
-        If IsDate(R.Cells("FechaN").Value) Then DateTimePicker1.Value = R.Cells("FechaN").Value
-        If IsDate(R.Cells("FechaV").Value) Then DateTimePicker2.Value = R.Cells("FechaV").Value
-        CheckBox1.Checked = R.Cells("PoseeLic").Value.ToString = "1"
-        CheckBox2.Checked = R.Cells("EsEmple").Value.ToString = "1"
-        CheckBox3.Checked = R.Cells("Activo").Value.ToString = "1"
-        PictureBox1.Image = Imagen(R.Cells("Imagen").Value)
+        RichTextBox1.Text = R("Observa").ToString
+        If IsDate(R("FechaN")) Then DateTimePicker1.Value = R("FechaN")
+        If IsDate(R("FechaV")) Then DateTimePicker2.Value = R("FechaV")
+        CheckBox1.Checked = R("PoseeLic").ToString = "1"
+        CheckBox2.Checked = R("EsEmple").ToString = "1"
+        CheckBox3.Checked = R("Activo").ToString = "1"
+        PictureBox1.Image = Imagen(R("Imagen"))
         TextBox1.ReadOnly = True
         Button3.Enabled = True
         Button4.Enabled = True

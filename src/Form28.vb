@@ -39,20 +39,17 @@ Public Class Form28
     End Sub
 
     Private Sub MultiData_CurrentCellChanged(sender As Object, e As EventArgs) Handles MultiData.CurrentCellChanged
-        Dim R As DataGridViewRow = MultiData.CurrentRow
-        If R Is Nothing Then Exit Sub
+        If MultiData.CurrentRow Is Nothing Then Exit Sub
+        Dim R As DataRowView = MultiData.CurrentRow.DataBoundItem
         For N As Integer = 1 To 21
-            If Campos(N) <> "" Then
-                Dim V As Object = R.Cells(Campos(N)).Value
-                Controls("TextBox" & N).Text = If(TypeOf V Is Decimal, Format(V, "0.##"), V.ToString)
-            End If
+            If Campos(N) <> "" Then Controls("TextBox" & N).Text = If(TypeOf R(Campos(N)) Is Decimal, Format(R(Campos(N)), "0.##"), R(Campos(N)).ToString)
         Next
-        RichTextBox1.Text = R.Cells("Observa").Value.ToString
-        Label30.Text = R.Cells("DesMeca").Value.ToString
-        Label31.Text = R.Cells("DesZona").Value.ToString
-        CheckBox1.Checked = R.Cells("Activo").Value.ToString = "1"
-        CheckBox2.Checked = R.Cells("EsInterno").Value.ToString = "1"
-        PictureBox1.Image = Form27.Imagen(R.Cells("Imagen").Value)
+        RichTextBox1.Text = R("Observa").ToString
+        Label30.Text = R("DesMeca").ToString
+        Label31.Text = R("DesZona").ToString
+        CheckBox1.Checked = R("Activo").ToString = "1"
+        CheckBox2.Checked = R("EsInterno").ToString = "1"
+        PictureBox1.Image = Form27.Imagen(R("Imagen"))
         TextBox1.ReadOnly = True
         Button3.Enabled = True
         Button4.Enabled = True

@@ -63,7 +63,6 @@ Partial Class Form37
         Me.MultiData.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
-        Me.MultiData.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
         Me.MultiData.BackgroundColor = System.Drawing.SystemColors.ControlLightLight
         Me.MultiData.Location = New System.Drawing.Point(12, 57)
         Me.MultiData.MultiSelect = False

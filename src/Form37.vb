@@ -12,6 +12,7 @@ Public Class Form37
         MultiData.DataSource = MostrarPlantInventFiltro("", Replace(TextBox1.Text, "*", "%"), My.Settings.CodUsua)
         For Each Col As DataGridViewColumn In MultiData.Columns
             Col.Visible = {"CodPlan", "Descrip", "CodUbic", "CodInst"}.Contains(Col.Name)
+            Col.Width = If(Col.Name = "Descrip", 300, 90)
         Next
         PosicionarFilaDG_1("CodPlan", CodPlan, MultiData)
     End Sub

@@ -11,6 +11,7 @@ Public Class Form43
             col.ReadOnly = col.Name = "Descrip"
         Next
         MultiData.Columns("Descrip").HeaderText = "Instancia"
+        MultiData.Columns("Descrip").Width = 200
         MultiData.Columns("ValueInt").HeaderText = "Próximo"
         MultiData.Columns("LenCorrel").HeaderText = "Largo"
     End Sub

@@ -93,7 +93,6 @@ Partial Class Form5
         Me.TextBox1.Name = "TextBox1"
         Me.TextBox1.Size = New System.Drawing.Size(100, 20)
         Me.TextBox1.TabIndex = 5
-        Me.TextBox1.Text = "0"
         '
         'TextBox6
         '
@@ -102,7 +101,6 @@ Partial Class Form5
         Me.TextBox6.Name = "TextBox6"
         Me.TextBox6.Size = New System.Drawing.Size(100, 20)
         Me.TextBox6.TabIndex = 6
-        Me.TextBox6.Text = "0"
         '
         'Label2
         '
@@ -120,7 +118,6 @@ Partial Class Form5
         Me.TextBox2.Name = "TextBox2"
         Me.TextBox2.Size = New System.Drawing.Size(100, 20)
         Me.TextBox2.TabIndex = 8
-        Me.TextBox2.Text = "0"
         '
         'TextBox7
         '
@@ -129,7 +126,6 @@ Partial Class Form5
         Me.TextBox7.Name = "TextBox7"
         Me.TextBox7.Size = New System.Drawing.Size(100, 20)
         Me.TextBox7.TabIndex = 9
-        Me.TextBox7.Text = "0"
         '
         'Label3
         '
@@ -147,7 +143,6 @@ Partial Class Form5
         Me.TextBox3.Name = "TextBox3"
         Me.TextBox3.Size = New System.Drawing.Size(100, 20)
         Me.TextBox3.TabIndex = 11
-        Me.TextBox3.Text = "0"
         '
         'TextBox8
         '
@@ -156,7 +151,6 @@ Partial Class Form5
         Me.TextBox8.Name = "TextBox8"
         Me.TextBox8.Size = New System.Drawing.Size(100, 20)
         Me.TextBox8.TabIndex = 12
-        Me.TextBox8.Text = "0"
         '
         'Label4
         '
@@ -174,7 +168,6 @@ Partial Class Form5
         Me.TextBox4.Name = "TextBox4"
         Me.TextBox4.Size = New System.Drawing.Size(100, 20)
         Me.TextBox4.TabIndex = 14
-        Me.TextBox4.Text = "0"
         '
         'TextBox9
         '
@@ -183,7 +176,6 @@ Partial Class Form5
         Me.TextBox9.Name = "TextBox9"
         Me.TextBox9.Size = New System.Drawing.Size(100, 20)
         Me.TextBox9.TabIndex = 15
-        Me.TextBox9.Text = "0"
         '
         'Label5
         '
@@ -201,7 +193,6 @@ Partial Class Form5
         Me.TextBox5.Name = "TextBox5"
         Me.TextBox5.Size = New System.Drawing.Size(100, 20)
         Me.TextBox5.TabIndex = 17
-        Me.TextBox5.Text = "0"
         '
         'TextBox10
         '
@@ -210,7 +201,6 @@ Partial Class Form5
         Me.TextBox10.Name = "TextBox10"
         Me.TextBox10.Size = New System.Drawing.Size(100, 20)
         Me.TextBox10.TabIndex = 18
-        Me.TextBox10.Text = "0"
         '
         'CheckBox1
         '

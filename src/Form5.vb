@@ -14,6 +14,9 @@ Public Class Form5
             Case Else : Dt = MostrarBaremosZonas(Codigo)
         End Select
         Label6.Text = "Baremos " & Tipo & ": " & Codigo
+        For N As Integer = 1 To 10
+            Controls("TextBox" & N).Text = "0"
+        Next
         If Dt Is Nothing Then Exit Sub
         For Each R As DataRow In Dt.Rows
             Dim N As Integer = R("NroLinea")

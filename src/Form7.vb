@@ -54,16 +54,20 @@ Public Class Form7
 
     End Sub
 
-    Sub FiltrarDoc()
+    Sub FiltrarDoc(Optional TipoElegido As String = "")
         Dim Filtro, TipoD As String
         Dim DtFac As DataTable
         Dim nrodoc As String = Replace(TextBox1.Text, "*", "%", 1)
 
         If TextBox1.Text <> "" Then
             Filtro = ""
-            DtFac = MostrarSAFACT(Filtro, TipoFac_Conf, TextBox1.Text, "", "", "", "", "", "")
+            DtFac = MostrarSAFACT(Filtro, If(TipoElegido <> "", TipoElegido, TipoFac_Conf), TextBox1.Text, "", "", "", "", "", "")
 
             If DtFac.Rows.Count > 0 Then
+                ' An invoice and a delivery note may share the number: only the first one is delivered.
+                For Each Otro As DataRow In DtFac.Select("TipoFac<>'" & DtFac.Rows(0).Item("TipoFac").ToString & "'")
+                    DtFac.Rows.Remove(Otro)
+                Next
                 DataFac.DataSource = DtFac 'En el DATAGRID Select * from... solo traigo una pocos CAMPOS
 
                 TipoD = ""
@@ -580,8 +584,8 @@ Public Class Form7
 
         Respuesta = Split(RespPreMod(CodMod, 1), "|") 'La longitud de respuesta, son la cantidad de campos que tiene la permisologia en total
         If Respuesta(0) = "SI" Then
-            ' Cleared first, so a non-empty BotonPres afterwards means a document was chosen in
-            ' Form14.
+            ' Cleared first, so a non-empty BotonPres afterwards is the type of the document chosen
+            ' in Form14.
             BotonPres = ""
             Form14.ShowDialog()
             Form14.Close()
@@ -590,7 +594,7 @@ Public Class Form7
                 ' chosen number.
                 TextBox1.Text = NumeroD
                 TextBox2.Text = ""
-                FiltrarDoc()
+                FiltrarDoc(BotonPres)
                 TextBox2.Focus()
             End If
         Else

@@ -38,6 +38,7 @@ Public Class Form8
         End Select
         For Each Col As DataGridViewColumn In MultiData.Columns
             Col.Visible = Campos.Contains(Col.Name, StringComparer.OrdinalIgnoreCase)
+            Col.Width = If(Col.Name.StartsWith("Cod") Or Col.Name = "NumeroD" Or Col.Name = "EsEmpaque", 80, 200)
         Next
     End Sub
 

@@ -103,7 +103,7 @@ WHERE A.CodProd=@CodProd")
         Try
             cmd.ExecuteNonQuery()
         Catch ex As Exception
-            MessageBox.Show(ex.Message, "Error al Insertar Registro", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error al Borrar Partes", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             If cnn.State = ConnectionState.Open Then
                 cnn.Close()

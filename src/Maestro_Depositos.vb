@@ -32,7 +32,7 @@ Module Maestro_Depositos
                 Return Nothing
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message, "Error al MostrarImpuestos", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error al MostrarDepositos", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
         End Try
     End Function

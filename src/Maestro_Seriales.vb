@@ -32,7 +32,7 @@ Module Maestro_Seriales
                 Return Nothing
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message, "Error al MostrarImpuestos", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error al MostrarCantProdSeri", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
         End Try
     End Function

@@ -43,7 +43,7 @@ Module Maestros
                 Return Nothing
             End If
         Catch ex As Exception
-            MsgBox("Error al ejecutar Query MostrarNiveles", MsgBoxStyle.Information, "Alerta de comando")
+            MsgBox("Error al ejecutar Query MostrarVendedores", MsgBoxStyle.Information, "Alerta de comando")
             Return Nothing
         End Try
 

@@ -1,5 +1,3 @@
-Imports System.Data.SqlClient
-Imports System.Globalization
 Module OperInventario
     ''' <summary>
     ''' Documentos de inventario (SAOPEI) para ReportesTip2 y Form8. TipoOpi_F es una letra o la lista
@@ -9,14 +7,14 @@ Module OperInventario
     Public Function MostrarSAOPEI(ByRef TipoOpi_F As String, Filtro_F As String, NumeroD_F As String, FechaDesde As String, FechaHasta As String) As DataTable
         Try
             Conexion()
-            cmd = New SqlCommand("", cnn)
+            cmd = New SqlClient.SqlCommand("", cnn)
             Dim Tipos As New List(Of String)
             For Each Tipo As String In If(TipoOpi_F, "").Split(New String() {"','"}, StringSplitOptions.None)
                 Tipos.Add("@Tipo" & Tipos.Count)
                 cmd.Parameters.AddWithValue(Tipos.Last, Tipo)
             Next
-            cmd.Parameters.AddWithValue("@Desde", Date.ParseExact(FechaDesde, "yyyyMMdd", CultureInfo.InvariantCulture))
-            cmd.Parameters.AddWithValue("@Hasta", Date.ParseExact(FechaHasta, "yyyyMMdd", CultureInfo.InvariantCulture).AddDays(1))
+            cmd.Parameters.AddWithValue("@Desde", Date.ParseExact(FechaDesde, "yyyyMMdd", Globalization.CultureInfo.InvariantCulture))
+            cmd.Parameters.AddWithValue("@Hasta", Date.ParseExact(FechaHasta, "yyyyMMdd", Globalization.CultureInfo.InvariantCulture).AddDays(1))
             cmd.Parameters.AddWithValue("@Filtro", If(Filtro_F, ""))
             cmd.Parameters.AddWithValue("@NumeroD", If(NumeroD_F, ""))
             cmd.CommandText = "SELECT CASE A.TipoOpI WHEN 'O' THEN 'CAR' WHEN 'P' THEN 'DES' WHEN 'Q' THEN 'AJU' WHEN 'N' THEN 'TRA' ELSE 'ESP' END Doc,
@@ -29,7 +27,7 @@ Module OperInventario
                 If(Filtro_F <> "", "AND (A.NumeroD LIKE @Filtro+'%' OR A.UsoMat LIKE @Filtro+'%' OR C.Descrip LIKE @Filtro+'%') ", "") &
                 If(NumeroD_F <> "", "AND A.NumeroD=@NumeroD ", "") & "ORDER BY A.FechaE DESC, A.NumeroD DESC"
             Using TablaT As New DataTable
-                Using OrdeAdapter As New SqlDataAdapter(cmd)
+                Using OrdeAdapter As New SqlClient.SqlDataAdapter(cmd)
                     OrdeAdapter.Fill(TablaT)
                     Return TablaT
                 End Using

@@ -63,8 +63,8 @@ Public Class ReportesTip3
     End Sub
     Sub ReportImprimir()
         With PrintDialog1
-            .AllowSomePages = True
-            .PrintToFile = True
+            .AllowSomePages = False
+            .PrintToFile = False
         End With
         If PrintDialog1.ShowDialog() = DialogResult.OK Then
             Config()

@@ -59,13 +59,14 @@ Module Usuarios
     End Function
 
     ''' <summary>
-    ''' 1 = usuario y clave correctos, 0 = clave inválida, 2 = el usuario no existe. Un usuario sin
-    ''' clave guardada no entra.
+    ''' 1 = usuario y clave correctos, 0 = clave inválida, 2 = el usuario no existe. La clave no
+    ''' distingue mayúsculas (las cajas de clave escriben en mayúsculas); un usuario sin clave
+    ''' guardada no entra.
     ''' </summary>
     Public Function VerificarClave(Dt As DataTable, Clave_F As String) As Integer
         If Dt Is Nothing OrElse Dt.Rows.Count = 0 Then Return 2
         If IsDBNull(Dt.Rows(0)("Password")) Then Return 0
-        Return If(CStr(Dt.Rows(0)("Password")) = Clave_F, 1, 0)
+        Return If(UCase(Dt.Rows(0)("Password")) = UCase(Clave_F), 1, 0)
     End Function
 
     ''' <summary>

@@ -17,7 +17,7 @@ Module Utilitarios
         Regional.NumberFormat.CurrencyGroupSeparator = "."
         Regional.DateTimeFormat.ShortDatePattern = "dd/MM/yyyy"
         Regional.DateTimeFormat.DateSeparator = "/"
-        Application.CurrentCulture = Regional
+        Threading.Thread.CurrentThread.CurrentCulture = Regional
         CultureInfo.DefaultThreadCurrentCulture = Regional
     End Sub
 

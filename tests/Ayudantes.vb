@@ -45,6 +45,7 @@ Friend Module Ayudantes
             Sub()
                 Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
                 AddHandler Application.ThreadException, Sub(s, e) If ErrorUI Is Nothing Then ErrorUI = e.Exception
+                Configuracion_Regional_Personalizado()
                 Dim Control As New Control()
                 Control.CreateControl()
                 Dim Reloj As New System.Windows.Forms.Timer With {.Interval = 50}
@@ -73,7 +74,13 @@ Friend Module Ayudantes
                 Dim Accion = Pendientes.FirstOrDefault(Function(P) P.Key.IsInstanceOfType(F))
                 If Accion.Key IsNot Nothing Then
                     Pendientes.Remove(Accion)
-                    Accion.Value.Invoke(F)
+                    F.BeginInvoke(New Action(Sub()
+                                                 Try
+                                                     Accion.Value.Invoke(F)
+                                                 Catch ex As Exception
+                                                     If ErrorUI Is Nothing Then ErrorUI = ex
+                                                 End Try
+                                             End Sub))
                 End If
             End If
         Next
@@ -103,10 +110,12 @@ Friend Module Ayudantes
     ''' </summary>
     Public Sub EnUI(Accion As Action)
         Arrancar()
+        Configuracion_Regional_Personalizado()
         ErrorUI = Nothing
         Dim Hecho As IAsyncResult = Ancla.BeginInvoke(
             Sub()
                 Try
+                    Configuracion_Regional_Personalizado()
                     Accion()
                 Catch ex As Exception
                     If ErrorUI Is Nothing Then ErrorUI = ex
@@ -121,7 +130,7 @@ Friend Module Ayudantes
                              Next
                          End Sub)
             Hecho.AsyncWaitHandle.WaitOne(TimeSpan.FromSeconds(30))
-            Throw New TimeoutException("La interfaz quedó esperando en: " & Abiertos)
+            Throw New TimeoutException("La interfaz quedó esperando en: " & Abiertos, ErrorUI)
         End If
         If ErrorUI IsNot Nothing Then Throw New Exception("Error en la interfaz", ErrorUI)
     End Sub
@@ -153,6 +162,7 @@ Friend Module Ayudantes
         Dim P As Process = Process.Start(New ProcessStartInfo(Programa, Argumentos) With {
             .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
         AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not P.HasExited Then P.Kill()
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() If Not P.HasExited Then P.Kill()
         If Listo <> "" Then
             Do
                 Dim Linea As String = P.StandardOutput.ReadLine()
@@ -169,7 +179,7 @@ Friend Module Ayudantes
     ''' </summary>
     Public Function Servidor() As String
         If Cadena Is Nothing Then
-            Dim Datos As String = Path.Combine(Path.GetTempPath(), "talnorio_pruebas_" & Process.GetCurrentProcess().Id)
+            Dim Datos As String = Path.GetFullPath("datos_sql")
             Dim Puerto As Integer = PuertoLibre()
             Dim Stub As String = Path.Combine(Raiz, "stubs", "SqlServer")
             Lanzar("dotnet", String.Format("""{0}"" --puerto {1} --datos ""{2}"" --login sa={3} --cargar EMPRESADEMO=""{4}""",
@@ -179,6 +189,8 @@ Friend Module Ayudantes
         End If
         Conex.ConxSQL = Cadena
         TALNORIO.My.MySettings.Default.ConxSQL = Cadena
+        Reportes.CNX_Report1 = "Provider= Sqlncli11.1;" & Cadena
+        Reportes.CNX_Report2 = Split(Split(Cadena, ";")(0), "=")(1) & ";EMPRESADEMO;sa;" & Clave & ";Yes"
         Return Cadena
     End Function
 
@@ -207,7 +219,7 @@ Friend Module Ayudantes
         Static Puerto As Integer
         If Puerto = 0 Then
             Puerto = PuertoLibre()
-            CarpetaCorreo = Path.Combine(Path.GetTempPath(), "talnorio_correo_" & Process.GetCurrentProcess().Id)
+            CarpetaCorreo = Path.GetFullPath("correo")
             Lanzar("/usr/bin/python3", String.Format("-m aiosmtpd -n -l 127.0.0.1:{0} -c aiosmtpd.handlers.Mailbox ""{1}""", Puerto, CarpetaCorreo), "")
             Dim Fin As Date = Now.AddSeconds(20)
             Do Until Conecta(Puerto) Or Now > Fin
@@ -234,3 +246,29 @@ Friend Module Ayudantes
     End Function
 
 End Module
+
+''' <summary>
+''' Base de las clases de prueba: todas corren en una carpeta de trabajo nueva (TALNORIO_TRABAJO, la de
+''' pruebas.sh, donde quedan las rutas C:\... del programa y los datos del sustituto), y al terminar
+''' cada prueba se descartan los formularios que dejó abiertos.
+''' </summary>
+Public MustInherit Class PruebaUI
+    Implements IDisposable
+
+    Shared Sub New()
+        Dim Trabajo As String = Environment.GetEnvironmentVariable("TALNORIO_TRABAJO")
+        If String.IsNullOrEmpty(Trabajo) Then Trabajo = Path.Combine(Path.GetTempPath(), "talnorio_" & Process.GetCurrentProcess().Id)
+        Directory.CreateDirectory(Trabajo)
+        Environment.CurrentDirectory = Trabajo
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Respuesta = DialogResult.None
+        EnUI(Sub()
+                 For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
+                     F.Dispose()
+                 Next
+             End Sub)
+    End Sub
+
+End Class

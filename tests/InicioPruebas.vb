@@ -1,4 +1,5 @@
 Public Class InicioPruebas
+    Inherits PruebaUI
 
     <Fact>
     Public Sub LaBienvenidaSeCierraSolaTrasSusTreintaTics()

@@ -1,4 +1,5 @@
 Public Class PermisosPruebas
+    Inherits PruebaUI
 
     Private Function Nodo(Arbol As TreeView, Inicio As String) As TreeNode
         Return Arbol.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(N) N.Text.StartsWith(Inicio))

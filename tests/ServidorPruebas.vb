@@ -1,4 +1,5 @@
 Public Class ServidorPruebas
+    Inherits PruebaUI
 
     <Fact>
     Public Sub LaConexionEntraConElUsuarioDeDemostracionYFallaConOtraClave()

@@ -430,7 +430,7 @@ INSERT INTO SAPROD (CodProd, Descrip, Refere, Marca, CodInst, Unidad, UndEmpaq, 
 INSERT INTO SAPROD (CodProd, Descrip, Refere, Marca, CodInst, Unidad, UndEmpaq, CantEmpaq, EsEmpaque, CostAct, CostPro, CostAnt, Precio1, Precio2, Precio3, PrecioU, PrecioU2, PrecioU3, Peso, Existen, ExUnidad)
     VALUES ('A002', 'ACEITE DE SOYA 1 GL', 'ACS1', 'CRISOL', 1, 'CAJA', 'GALON', 4, 1, 1200, 1200, 1150, 1500, 1450, 1400, 400, 390, 380, 15, 32, 2)
 INSERT INTO SAPROD (CodProd, Descrip, Refere, Marca, CodInst, Unidad, UndEmpaq, CantEmpaq, EsEmpaque, CostAct, CostPro, CostAnt, Precio1, Precio2, Precio3, PrecioU, PrecioU2, PrecioU3, Peso, Existen, ExUnidad, EsExento)
-    VALUES ('B001', 'AGUA PURIFICADA 20 L', 'AGU20', 'CRISTAL', 2, 'BOTELLON', 'UND', 1, 0, 50, 50, 50, 80, 75, 70, 0, 0, 0, 20, 90, 0, 1)
+    VALUES ('B001', 'AGUA PURIFICADA 20 L', 'AGU20', 'CRISTAL', 2, 'BOTE', 'UND', 1, 0, 50, 50, 50, 80, 75, 70, 0, 0, 0, 20, 90, 0, 1)
 INSERT INTO SAPROD (CodProd, Descrip, Refere, Marca, CodInst, Unidad, UndEmpaq, CantEmpaq, EsEmpaque, CostAct, CostPro, CostAnt, Precio1, Precio2, Precio3, PrecioU, PrecioU2, PrecioU3, Peso, Existen, ExUnidad)
     VALUES ('B002', 'REFRESCO DE COLA 2 L', 'COL2', 'ROJITA', 2, 'PACA', 'UND', 6, 1, 300, 300, 290, 420, 400, 390, 75, 72, 70, 12, 40, 3)
 INSERT INTO SAEXIS (CodProd, CodUbic, Existen, ExUnidad, PuestoI) VALUES ('A001', '01', 100, 0, 'P1-A')
@@ -488,4 +488,27 @@ INSERT INTO SAITEMFAC (TipoFac, NumeroD, NroLinea, CodItem, CodUbic, CodVend, De
     VALUES ('C', '00000001', 1, 'A001', '01', 'V02', 'ARROZ SELECTO 5 LB', 'ARZ5', 8, 150, 200, 200, 288, 1600, GETDATE())
 INSERT INTO SAITEMFAC (TipoFac, NumeroD, NroLinea, CodItem, CodUbic, CodVend, Descrip1, Refere, Cantidad, Costo, Precio, PriceO, MtoTax, TotalItem, FechaE)
     VALUES ('C', '00000001', 2, 'B002', '01', 'V02', 'REFRESCO DE COLA 2 L', 'COL2', 3, 300, 400, 400, 216, 1200, GETDATE())
+GO
+
+-- ---- the report catalogue (the formats the report engine draws by name) ----
+-- TipoDoc: the document type the host prints with that format (Reportes.VerNombRepAsig).
+CREATE TABLE SAREPORTES (
+    Nombre   VARCHAR(60)  NOT NULL PRIMARY KEY,
+    Grupo    VARCHAR(20)  DEFAULT '' NOT NULL,
+    TipoDoc  VARCHAR(40)  DEFAULT '' NOT NULL,
+    Titulo   VARCHAR(100) DEFAULT '' NOT NULL,
+    Hoja     VARCHAR(20)  DEFAULT 'Carta' NOT NULL,
+    Consulta VARCHAR(MAX) NOT NULL,
+    Orden    VARCHAR(100) DEFAULT '' NOT NULL)
+CREATE TABLE SAREPTABLAS (Tabla VARCHAR(40) NOT NULL PRIMARY KEY, Alias VARCHAR(40) NOT NULL)
+GO
+DECLARE @Opi VARCHAR(MAX), @Fac VARCHAR(MAX)
+SET @Opi = 'SELECT O.NroUnico, O.TipoOpI, O.NumeroD, O.FechaE Fecha, I.CodUbic Deposito, I.CodItem Codigo, I.Descrip1 Descripcion, I.Cantidad, I.Costo, I.TotalItem Total FROM SAOPEI O INNER JOIN SAITEMOPI I ON I.CodSucu=O.CodSucu AND I.TipoOpI=O.TipoOpI AND I.NumeroD=O.NumeroD'
+SET @Fac = 'SELECT F.NroUnico, F.TipoFac, F.NumeroD, F.FechaE Fecha, F.CodClie, F.Descrip Cliente, I.NroLinea Linea, I.CodItem Codigo, I.Descrip1 Descripcion, I.Cantidad, I.Precio, I.TotalItem Total FROM SAFACT F INNER JOIN SAITEMFAC I ON I.TipoFac=F.TipoFac AND I.NumeroD=F.NumeroD'
+INSERT INTO SAREPORTES (Nombre, Grupo, TipoDoc, Titulo, Consulta, Orden) VALUES ('Cargo de Inventario', 'INVENTARIO', 'Cargo de inventario', 'CARGO DE INVENTARIO', @Opi, 'Codigo')
+INSERT INTO SAREPORTES (Nombre, Grupo, TipoDoc, Titulo, Consulta, Orden) VALUES ('Descargo de Inventario', 'INVENTARIO', 'Descargo de inventario', 'DESCARGO DE INVENTARIO', @Opi, 'Codigo')
+INSERT INTO SAREPORTES (Nombre, Grupo, TipoDoc, Titulo, Consulta, Orden) VALUES ('Ajuste de Inventario', 'INVENTARIO', 'Ajuste de inventario', 'AJUSTE DE INVENTARIO', @Opi, 'Codigo')
+INSERT INTO SAREPORTES (Nombre, Grupo, TipoDoc, Titulo, Consulta, Orden) VALUES ('Traslado de Inventario', 'INVENTARIO', 'Traslado de inventario', 'TRASLADO DE INVENTARIO', @Opi, 'Codigo')
+INSERT INTO SAREPORTES (Nombre, Grupo, TipoDoc, Titulo, Consulta, Orden) VALUES ('Factura', 'VENTAS', 'Factura', 'FACTURA', @Fac, 'Linea')
+INSERT INTO SAREPORTES (Nombre, Grupo, TipoDoc, Titulo, Consulta, Orden) VALUES ('Nota de Entrega', 'VENTAS', 'Nota de entrega', 'NOTA DE ENTREGA', @Fac, 'Linea')
 GO
