@@ -8,7 +8,7 @@ Public Class PerFormPre
     ''' </summary>
     Private Sub PerFormPre_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim DT As DataTable = PreguntasModulos(Modu_Pre)
-        DT.Columns.Add("SI/NO", GetType(Boolean)).SetOrdinal(0)
+        DT.Columns.Add("SI/NO", GetType(Boolean))
         For Each R As DataRow In DT.Rows
             R("CodNivl") = Nivl_Pre
             R("CodUsua") = User_Pre

@@ -13,7 +13,6 @@ Public Class DespachoPruebas
         With TALNORIO.My.MySettings.Default
             .CodUsua = "ADMIN" : .CodNivl = "1"
         End With
-        Reportes.CNX_Report1 = "Provider= Sqlncli11.1;" & Servidor()
         EnUI(Sub() Configuracion.ModificarConfig(1, 1, 0, 1, 0))
     End Sub
 

@@ -4,11 +4,10 @@ Imports System.Text.RegularExpressions
 Public Class ReportesPruebas
     Inherits PruebaUI
 
-    ' The add-on installed on the demo company, the report engine on the same connection (as Form1
-    ' sets it) and the host's mail account on the local SMTP server.
+    ' The add-on installed on the demo company (Servidor sets the report engine's connection, as Form1
+    ' does) and the host's mail account on the local SMTP server.
     Private Shared Sub Preparar()
         Instalado()
-        Reportes.CNX_Report1 = "Provider= Sqlncli11.1;" & Servidor()
         Consultar("UPDATE SACONF SET SMTPHost='127.0.0.1', SMTPPuerto=" & Correo())
     End Sub
 
