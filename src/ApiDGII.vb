@@ -53,7 +53,7 @@ Module ApiDGII
             End If
         End Try
     End Sub
-    Public Sub ModificarDatosLlaveRNC(ByRef LlaveRNC_F As String)
+    Public Function ModificarDatosLlaveRNC(ByRef LlaveRNC_F As String) As Boolean
         Conexion()
         Dim SQ3 As String
         ' There is no WHERE clause, so every SACONF row gets the new key.
@@ -62,6 +62,7 @@ Module ApiDGII
         CMD3.Parameters.AddWithValue("@LlaveRNC", Encriptar(LlaveRNC_F))
         Try
             CMD3.ExecuteNonQuery()
+            ModificarDatosLlaveRNC = True
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al modificar llave RNC", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
@@ -69,7 +70,7 @@ Module ApiDGII
                 cnn.Close()
             End If
         End Try
-    End Sub
+    End Function
     Public Function Consultar_RNC(ByRef RNC_F As String, ByVal EsLocal As Integer) As String
         Dim Rtrn As String = ""
         Dim DbFile As String = RutaArchRNC

@@ -119,7 +119,7 @@ Public Class Form2
     End Sub
 
     Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button5.Click
-        ModificarDatosLlaveRNC(TextBox7.Text)
+        If Not ModificarDatosLlaveRNC(TextBox7.Text) Then Exit Sub
         TextBox7.Text = ""
         MsgBox("Llave DGII guardada", MsgBoxStyle.Information)
     End Sub

@@ -26,6 +26,10 @@ Public Class Form4
         End If
     End Sub
 
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+        Close()
+    End Sub
+
     Private Sub Form4_Closing(sender As Object, e As CancelEventArgs) Handles Me.Closing
         Form11.Show()
     End Sub

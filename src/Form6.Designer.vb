@@ -57,11 +57,9 @@ Partial Class Form6
         '
         'Resp
         '
-        Me.Resp.DataPropertyName = "Resp"
-        Me.Resp.FalseValue = 0
+        Me.Resp.DataPropertyName = "SinClave"
         Me.Resp.HeaderText = "Entra sin clave"
         Me.Resp.Name = "Resp"
-        Me.Resp.TrueValue = 1
         Me.Resp.Width = 100
         '
         'Button1

@@ -6,7 +6,11 @@ Public Class Form6
     Private Sub Form6_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ActualizarTALNORIOPerLog()
         MultiData.AutoGenerateColumns = False
-        MultiData.DataSource = MostrarTALNORIOPerLog()
+        ' La casilla se enlaza a una columna Boolean (bajo Mono una columna INT no cambia al marcarla).
+        Dim DT As DataTable = MostrarTALNORIOPerLog()
+        DT.Columns.Add("SinClave", GetType(Boolean))
+        For Each R As DataRow In DT.Rows : R("SinClave") = R("Resp").ToString = "1" : Next
+        MultiData.DataSource = DT
     End Sub
 
     Private Sub MultiData_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles MultiData.CellDoubleClick

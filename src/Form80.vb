@@ -11,7 +11,7 @@ Public Class Form80
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
-        Dim Dt As DataTable = MostrarUsuarios(TextBox1.Text, "")
+        Dim Dt As DataTable = If(TextBox1.Text = "", Nothing, MostrarUsuarios(TextBox1.Text, ""))
         Select Case VerificarClave(Dt, TextBox2.Text)
             Case 1
                 ConAcceso = "1"

@@ -73,6 +73,7 @@ Module Usuarios
     ''' Con 1 guarda la sesión (CodUsua, DesUsua, CodNivl, DesNivl, EmailUsua) que Form11 lee.
     ''' </summary>
     Public Function ConsultarUsuario(ByRef Usuario_F As String, ByVal Clave_F As String) As Integer
+        If Usuario_F = "" Then Return 2
         Dim Dt As DataTable = MostrarUsuarios(Usuario_F, "")
         Dim Resp As Integer = VerificarClave(Dt, Clave_F)
         If Resp = 1 Then

@@ -116,13 +116,16 @@ Public Class ConexionPruebas
                                Rechazo = Usuarios.ConAcceso
                                F.TextBox1.Text = "NADIE"
                                F.Button1.PerformClick()
+                               F.TextBox2.Text = "ADMIN"
+                               F.Button1.PerformClick()
+                               Rechazo &= Usuarios.ConAcceso
                                F.TextBox1.Text = "ADMIN"
                                F.TextBox2.Text = "ADMIN"
                                F.Button1.PerformClick()
                            End Sub)
         Dim Textos = Mensajes(Sub() Formas.Form80.ShowDialog())
-        Assert.Equal({"Contraseña Invalida", "Usuario No Existe"}, Textos)
-        Assert.Equal({"0", "1", "1"}, {Rechazo, Usuarios.ConAcceso, Usuarios.CodNivl})
+        Assert.Equal({"Contraseña Invalida", "Usuario No Existe", "Usuario No Existe"}, Textos)
+        Assert.Equal({"00", "1", "1"}, {Rechazo, Usuarios.ConAcceso, Usuarios.CodNivl})
     End Sub
 
     <Fact>
@@ -146,6 +149,22 @@ Public Class ConexionPruebas
         Dim R As DataRow = Consultar("SELECT * FROM TALNORIOConfig WHERE IdConf=1").Rows(0)
         Assert.Equal({1, 1, 1, 0, 1, 1, 0}, {R("EsFact"), R("EsNotaE"), R("EsServ"), R("ReportDet"), R("ReportCon"), R("EsCorrelS"), R("EsCorrelG")}.Select(Function(V) CInt(V)))
         Assert.Equal("A','C", Configuracion.TipoFac_Conf)
+    End Sub
+
+    <Fact>
+    Public Sub Form2SinEmpresaConectadaNoDiceQueGuardoLaLlaveDGII()
+        Servidor()
+        Conex.ConxSQL = ""
+        AlAbrir(Of Form2)(Sub(F)
+                              F.ComboBox1.Text = "República Dominicana"
+                              F.TextBox7.Text = "LLAVE-PRUEBA"
+                              F.Button5.PerformClick()
+                              F.Close()
+                          End Sub)
+        Dim T = Mensajes(Sub() Formas.Form2.ShowDialog())
+        Servidor()
+        Assert.Equal("Sin conexión a base de datos", T(0))
+        Assert.DoesNotContain("Llave DGII guardada", T)
     End Sub
 
     ' --- DGII ---

@@ -26,7 +26,7 @@ Public Class LoginPruebas
         Dim T = Mensajes(Sub()
                              Dim F = Formas.Form1
                              F.Show()
-                             For Each Par In {"ADMIN|MALA", "NADIE|X", "ADMIN|ADMIN"}
+                             For Each Par In {"ADMIN|MALA", "NADIE|X", "|admin", "ADMIN|ADMIN"}
                                  F.TextBox1.Text = Par.Split("|"c)(0)
                                  F.TextBox2.Text = Par.Split("|"c)(1)
                                  F.Acceder()
@@ -34,7 +34,7 @@ Public Class LoginPruebas
                              Sesion = String.Join("|", TALNORIO.My.MySettings.Default.CodUsua, TALNORIO.My.MySettings.Default.CodNivl, TALNORIO.My.MySettings.Default.DesNivl)
                              F.Dispose()
                          End Sub)
-        Assert.Equal({"Contraseña Invalida", "Usuario No Existe", SinSerial}, T)
+        Assert.Equal({"Contraseña Invalida", "Usuario No Existe", "Usuario No Existe", SinSerial}, T)
         Assert.Equal("ADMIN|1|Directiva", Sesion)
     End Sub
 
@@ -168,15 +168,19 @@ Public Class LoginPruebas
     Public Sub Form4MuestraElEstadoYSuValidacionEsRechazada()
         EmpresaGuardada()
         Dim Estado As String = ""
+        Dim Cerrado As Boolean
         Dim T = Mensajes(Sub()
                              Dim F = Formas.Form4
                              F.Show()
                              Estado = F.Label3.Text & "|" & F.Label4.Text
                              F.Button1.PerformClick()
-                             F.Dispose()
+                             F.Button2.PerformClick()
+                             Cerrado = Not F.Visible And Application.OpenForms.OfType(Of Form11).Any(Function(M) M.Visible)
+                             Formas.Form11 = Nothing
                          End Sub)
         Assert.Equal("Días de licencia TALNORIO: 0|Días sin validar: 0", Estado)
-        Assert.Equal("La plataforma de licencias no validó la licencia" & vbCr & "Llame a su representante Saint", T.Last())
+        Assert.Contains("La plataforma de licencias no validó la licencia" & vbCr & "Llame a su representante Saint", T)
+        Assert.True(Cerrado)
         Assert.Equal(0, Consultar("SELECT * FROM TALNORIOReg").Rows.Count)
     End Sub
 

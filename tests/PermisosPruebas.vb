@@ -100,13 +100,16 @@ Public Class PermisosPruebas
         Return F.MultiData.Rows.Cast(Of DataGridViewRow).First(Function(R) R.Cells("CodNivl").Value.ToString = "1")
     End Function
 
-    <Fact>
-    Public Sub ElIngresoGuardadoDeUnaEstacionSeAsigna()
-        Instalado()
+    ''' <summary>Abre Form6 desde PerFormPpal, marca o desmarca con un clic la casilla de la estación y guarda.</summary>
+    Private Function MarcarIngresoGuardado(CodUsua As String) As Boolean
+        Dim Marcada As Boolean
         AlAbrir(Of Form6)(Sub(F)
                               Dim Fila = F.MultiData.Rows.Cast(Of DataGridViewRow).First(Function(R) R.Cells("Estacion").Value.ToString = Conex.Estacion)
-                              Fila.Cells("CodUsua").Value = "ADMIN"
-                              Fila.Cells("Resp").Value = 1
+                              Marcada = CBool(Fila.Cells("Resp").FormattedValue)
+                              Fila.Cells("CodUsua").Value = CodUsua
+                              F.MultiData.CurrentCell = Fila.Cells("Resp")
+                              GetType(DataGridViewCell).GetMethod("OnContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                                  Invoke(Fila.Cells("Resp"), {New DataGridViewCellEventArgs(Fila.Cells("Resp").ColumnIndex, Fila.Index)})
                               F.Button1.PerformClick()
                           End Sub)
         Mensajes(Sub()
@@ -114,8 +117,17 @@ Public Class PermisosPruebas
                      Formas.PerFormPpal.Button4.PerformClick()
                      Formas.PerFormPpal.Close()
                  End Sub)
+        Return Marcada
+    End Function
+
+    <Fact>
+    Public Sub ElIngresoGuardadoDeUnaEstacionSeAsignaYSeQuita()
+        Instalado()
+        Consultar("UPDATE TALNORIOPerLog SET CodUsua='', Resp=0")
+        Assert.False(MarcarIngresoGuardado("ADMIN"))
         Assert.Equal("1 ADMIN", Permisologia.MostraPerLog())
-        Permisologia.ModificarPermisosLog()
+        Assert.True(MarcarIngresoGuardado("ADMIN"))
+        Assert.Equal("0 ADMIN", Permisologia.MostraPerLog())
     End Sub
 
     <Fact>
