@@ -114,7 +114,7 @@ Module Email_Installer
                 Next
                 Mensaje.Subject = Asunto
                 Mensaje.Body = Cuerpo
-                If RutaAdjunto <> "" Then Mensaje.Attachments.Add(New Attachment(RutaAdjunto))
+                If RutaAdjunto <> "" Then Mensaje.Attachments.Add(New Attachment(RutaAdjunto) With {.Name = IO.Path.GetFileName(Replace(RutaAdjunto, "\", "/"))})
                 Using Cliente As New SmtpClient(EmailSaint.Host, CInt(EmailSaint.Puerto))
                     Cliente.EnableSsl = EmailSaint.Ssl
                     Cliente.Credentials = New NetworkCredential(EmailSaint.Email, EmailSaint.Password)

@@ -239,7 +239,7 @@ Public Class Form10
     Private Sub Button10_Click(sender As Object, e As EventArgs) Handles Button10.Click
         If DataItem.SelectedRows.Count > 0 AndAlso Puede(7) Then
             For Each Fila As DataGridViewRow In DataItem.SelectedRows
-                DataItem.Rows.Remove(Fila)
+                CType(DataItem.DataSource, DataTable).Rows.Remove(CType(Fila.DataBoundItem, DataRowView).Row)
             Next
         End If
     End Sub

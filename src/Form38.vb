@@ -234,10 +234,9 @@ Public Class Form38
     'Click----------------------------------------
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         If DataUser.Rows.Count > 0 Then
-            ' Removing a row from the bound grid also removes it from its DataTable, which is what
-            ' gets saved.
+            ' Se quita de la DataTable, que es lo que se guarda (bajo Mono quitarla del grid no basta).
             For Each furow As DataGridViewRow In DataUser.SelectedRows
-                DataUser.Rows.Remove(furow)
+                TryCast(DataUser.DataSource, DataTable).Rows.Remove(CType(furow.DataBoundItem, DataRowView).Row)
             Next
             DataUser.Focus()
         End If
@@ -346,7 +345,7 @@ Public Class Form38
     Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click
         If DataItem.Rows.Count > 0 Then
             For Each furow As DataGridViewRow In DataItem.SelectedRows
-                DataItem.Rows.Remove(furow)
+                TryCast(DataItem.DataSource, DataTable).Rows.Remove(CType(furow.DataBoundItem, DataRowView).Row)
             Next
             DataItem.Focus()
         End If

@@ -546,7 +546,7 @@ DELETE FROM SAITEMOPI WHERE TipoOpi=@TipoOpi AND NumeroD IN(" & NumerosD & ");"
                 USOMAT, LINEA1_F, LINEA2_F, LINEA3_F, LINEA4_F, LINEA5_F, LINEA6_F, LINEA7_F, LINEA8_F, LINEA9_F, LINEA10_F As String
             CodSucu_F = My.Settings.CodSucu : TipoOpi = TipoOpi_F : Fecha = FechaE : CodUsua = My.Settings.CodUsua
             CodEsta = Estacion : CodOper = Despacho.CodOper : CodUbic = CadSQL(Maestro_Depositos.CodUbic) : CodUbic2 = CadSQL(Maestro_Depositos.CodUbic2) : RESPONSABLE = CadSQL(Responsable1)
-            APROBADOR = CadSQL(Responsable2) : USOMAT = CadSQL(UsoMat) : LINEA1_F = CadSQL(Linea1) : LINEA2_F = CadSQL(Linea2)
+            APROBADOR = CadSQL(Responsable2) : USOMAT = CadSQL(InventFisico.UsoMat) : LINEA1_F = CadSQL(Linea1) : LINEA2_F = CadSQL(Linea2)
             LINEA3_F = CadSQL(Linea3) : LINEA4_F = CadSQL(Linea4) : LINEA5_F = CadSQL(Linea5) : LINEA6_F = CadSQL(Linea6)
             LINEA7_F = CadSQL(Linea7) : LINEA8_F = CadSQL(Linea8) : LINEA9_F = CadSQL(Linea9) : LINEA10_F = CadSQL(Linea10)
             Dim RETORNAFNC As String = ""

@@ -7,8 +7,9 @@ Public Class ReportesEmail
 
     Private Sub ReportesEmail_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         TextBox1.Text = MultiCorreo
-        TextBox4.Text = Path.GetFileNameWithoutExtension(RutaPrimerDoc)
-        Label6.Text = "Adjunto: " & Path.GetFileName(RutaPrimerDoc)
+        ' Las rutas del programa usan "\", que fuera de Windows no es separador para Path.
+        TextBox4.Text = Path.GetFileNameWithoutExtension(Replace(RutaPrimerDoc, "\", "/"))
+        Label6.Text = "Adjunto: " & Path.GetFileName(Replace(RutaPrimerDoc, "\", "/"))
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click

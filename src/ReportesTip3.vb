@@ -63,8 +63,8 @@ Public Class ReportesTip3
     End Sub
     Sub ReportImprimir()
         With PrintDialog1
-            .AllowSomePages = False
-            .PrintToFile = False
+            .AllowSomePages = True
+            .PrintToFile = True
         End With
         If PrintDialog1.ShowDialog() = DialogResult.OK Then
             Config()

@@ -153,6 +153,38 @@ Public Class InventarioPruebas
     End Sub
 
     <Fact>
+    Public Sub UnaPlantillaModificadaGuardaSoloLosProductosQueQuedan()
+        InventFisico.InsertarPlantillaInv("PASILLO2", "PASILLO DOS", 0, "01", "")
+        Consultar("DELETE FROM TALNORIOPlantInvItem WHERE CodPlan='PASILLO2'
+                   INSERT INTO TALNORIOPlantInvItem (CodPlan,CodItem,CodUbic,EsServ) VALUES ('PASILLO2','A001','01',0)
+                   INSERT INTO TALNORIOPlantInvItem (CodPlan,CodItem,CodUbic,EsServ) VALUES ('PASILLO2','A002','01',0)")
+        Try
+            Mensajes(Sub()
+                         Formas.Form37.Show()
+                         AlAbrir(Of TALNORIO.Form38)(Sub(E)
+                                                         For Each R As DataGridViewRow In E.DataItem.Rows
+                                                             R.Selected = CStr(R.Cells("CodItem").Value) = "A002"
+                                                         Next
+                                                         E.Button7.PerformClick()
+                                                         AlAbrir(Of TALNORIO.Form8)(Sub(P)
+                                                                                        PosicionarFilaDG_1("CodItem", "B001", P.MultiData)
+                                                                                        P.Button1.PerformClick()
+                                                                                    End Sub)
+                                                         E.BeginInvoke(Sub()
+                                                                           E.Button5.PerformClick()
+                                                                           E.Button4.PerformClick()
+                                                                       End Sub)
+                                                     End Sub)
+                         PosicionarFilaDG_1("CodPlan", "PASILLO2", Formas.Form37.MultiData)
+                         Formas.Form37.Button2.PerformClick()
+                     End Sub)
+        Finally
+            EnUI(Sub() Formas.Form37 = Nothing)
+        End Try
+        Assert.Equal({"A001", "B001"}, Consultar("SELECT CodItem FROM TALNORIOPlantInvItem WHERE CodPlan='PASILLO2' ORDER BY CodItem").Rows.Cast(Of DataRow).Select(Function(R) CStr(R(0))))
+    End Sub
+
+    <Fact>
     Public Sub UnaPlantillaSeCreaSeModificaYSeBorra()
         Dim Plantilla = Function() Consultar("SELECT A.Descrip, B.CodItem FROM TALNORIOPlantInv A JOIN TALNORIOPlantInvItem B ON B.CodPlan=A.CodPlan WHERE A.CodPlan='PASILLO1'")
         Try
@@ -196,11 +228,54 @@ Public Class InventarioPruebas
         End Try
     End Sub
 
+    Private Function Items(TipoOpi As String, NumeroD As String) As String()
+        Return Consultar("SELECT CodItem FROM SAITEMOPI WHERE TipoOpI='" & TipoOpi & "' AND NumeroD='" & NumeroD & "' ORDER BY CodItem").Rows.Cast(Of DataRow).Select(Function(R) CStr(R(0))).ToArray()
+    End Function
+
     <Fact>
-    Public Sub ElReporteListaLosDocumentosYBorraElQueEstaEnEspera()
+    Public Sub UnaLineaBorradaNoQuedaEnElDocumentoEnEsperaNiEnElGuardado()
+        Dim Antes = Existencia("A001", "01")
+        For Each Tipo In {"R", "Q"}
+            EnConteo(Sub(F)
+                         F.TextBox1.Text = "01"
+                         F.Button6.PerformClick() : Contar(F, "A001", "01", "7") : Contar(F, "B001", "01", "60")
+                         For Each R As DataGridViewRow In F.DataItem.Rows
+                             R.Selected = CStr(R.Cells("CodItem").Value) = "A001"
+                         Next
+                         F.Button10.PerformClick()
+                         If Tipo = "R" Then
+                             F.Button12.PerformClick()
+                         Else
+                             F.ComboBox1.SelectedValue = "Q" : F.Button13.PerformClick()
+                         End If
+                     End Sub)
+            Assert.Equal({"B001"}, Items(Tipo, ControlZ.NumeroD))
+        Next
+        Assert.Equal(Antes, Existencia("A001", "01"))
+    End Sub
+
+    <Fact>
+    Public Sub UnConteoGuardadoLlegaPorCorreoALosDestinatariosDeLaEmpresaConSuPdf()
+        Consultar("UPDATE SACONF SET SMTPHost='127.0.0.1', SMTPPuerto=" & Correo())
+        EnConteo(Sub(F)
+                     F.TextBox1.Text = "02"
+                     F.Button6.PerformClick() : Contar(F, "B002", "02", "15")
+                     F.ComboBox1.SelectedValue = "Q" : F.Button13.PerformClick()
+                 End Sub)
+        Dim Pdf As String = Nothing
+        Dim Mensaje As String = ReportesPruebas.Recibido("Inventario Fisico al", Pdf)
+        Assert.Contains("To: inventario@empresademo.local", Mensaje)
+        Assert.Contains("X-RcptTo: inventario@empresademo.local, gerencia@empresademo.local", Mensaje)
+        Assert.Contains("filename=""Ajuste de inventario TALNORIO Nro " & ControlZ.NumeroD & ".pdf""", Mensaje)
+        Assert.Contains("(REFRESCO DE COLA 2 L)", Pdf)
+    End Sub
+
+    <Fact>
+    Public Sub ElReporteListaLosDocumentosConSuComentarioYBorraElQueEstaEnEspera()
         Dim Espera As String = ""
         EnConteo(Sub(F)
                      F.TextBox1.Text = "01"
+                     F.TextBox6.Text = "CONTEO DE PASILLO 3"
                      F.Button6.PerformClick() : Contar(F, "B001", "01", "4")
                      F.Button12.PerformClick()
                      Espera = ControlZ.NumeroD
@@ -210,7 +285,7 @@ Public Class InventarioPruebas
                 Sub()
                     Dim R = Formas.ReportesTip2
                     R.Show()
-                    Assert.Contains(R.MultiData.Rows.Cast(Of DataGridViewRow), Function(X) CStr(X.Cells("NumeroD").Value) = Espera And CStr(X.Cells("Doc").Value) = "ESP")
+                    Assert.Contains(R.MultiData.Rows.Cast(Of DataGridViewRow), Function(X) CStr(X.Cells("NumeroD").Value) = Espera And CStr(X.Cells("Doc").Value) = "ESP" And CStr(X.Cells("Descrip").Value) = "CONTEO DE PASILLO 3")
                     R.ComboBox1.SelectedValue = "R" : R.TextBox1.Text = Espera : R.BuscarFiltro()
                     Assert.Equal(1, R.MultiData.Rows.Count)
                     R.MultiData.Rows(0).Selected = True

@@ -30,11 +30,11 @@ Public Class ReportesPruebas
         Return Encoding.GetEncoding(1252).GetString(Bytes)
     End Function
 
-    ' The message received for Asunto and the text of its PDF attachment.
-    Private Shared Function Recibido(Asunto As String, ByRef Pdf As String) As String
-        For Each Archivo In Directory.GetFiles(CarpetaCorreos)
+    ' The newest message received for Asunto and the text of its PDF attachment.
+    Friend Shared Function Recibido(Asunto As String, ByRef Pdf As String) As String
+        For Each Archivo In Directory.GetFiles(CarpetaCorreos).OrderByDescending(Function(A) File.GetLastWriteTime(A))
             Dim Texto As String = File.ReadAllText(Archivo)
-            If Not Regex.IsMatch(Texto, "Subject: [^\r\n]*" & Regex.Escape(Asunto)) Then Continue For
+            If Not Regex.IsMatch(Texto, "Subject: " & Regex.Escape(Asunto)) Then Continue For
             Dim Adjunto = Regex.Match(Texto, "filename=[^\r\n]*\r?\n\r?\n([A-Za-z0-9+/=\r\n]+)")
             Pdf = If(Adjunto.Success, TextoPdf(Convert.FromBase64String(Adjunto.Groups(1).Value)), "")
             Return Texto
@@ -155,6 +155,7 @@ Public Class ReportesPruebas
         Dim Pdf As String = Nothing
         Dim Mensaje As String = Recibido("Entrega Parcial Nro " & Nro, Pdf)
         Assert.Contains("To: colmado@clientes.local", Mensaje)
+        Assert.Contains("filename=""Entrega Parcial Nro " & Nro & ".pdf""", Mensaje)
         Assert.Contains("archivo@empresademo.local", Mensaje)
         Assert.StartsWith("%PDF", Pdf)
         Assert.Contains("(ARROZ SELECTO 5 LB)", Pdf)
@@ -225,7 +226,7 @@ Public Class ReportesPruebas
     Public Sub ElAjusteDeInventarioSeEnviaALosCorreosDeLaEmpresa()
         Preparar()
         Ajuste()
-        Consultar("DELETE FROM TALNORIOEmail INSERT INTO TALNORIOEmail (Email,CC1,CO1) VALUES ('gerencia@empresademo.local','almacen@empresademo.local','auditoria@empresademo.local')")
+        Consultar("UPDATE TALNORIOEmail SET CO1='auditoria@empresademo.local'")
         Dim Lbl As Label = Nothing
         Dim Resultado As String = Nothing
         EnUI(Sub()
@@ -236,8 +237,8 @@ Public Class ReportesPruebas
         Assert.Equal("Email Enviado Con exito . . .", Lbl.Text)
         Dim Pdf As String = Nothing
         Dim Mensaje As String = Recibido("Inventario Fisico al", Pdf)
-        Assert.Contains("To: gerencia@empresademo.local", Mensaje)
-        Assert.Contains("X-RcptTo: gerencia@empresademo.local, almacen@empresademo.local, auditoria@empresademo.local", Mensaje)
+        Assert.Contains("To: inventario@empresademo.local", Mensaje)
+        Assert.Contains("X-RcptTo: inventario@empresademo.local, gerencia@empresademo.local, auditoria@empresademo.local", Mensaje)
         Assert.Contains("(ARROZ SELECTO 5 LB)", Pdf)
     End Sub
 

@@ -1,7 +1,8 @@
 -- Part of the stand-in for Microsoft SQL Server (see the README): the host ERP's tables, with the
 -- columns TALNORIO reads and writes, and a small demo company. Loaded into a new database with
 -- "--cargar EMPRESADEMO=stubs/SqlServer/host.sql"; batches are split on lines holding only GO.
--- The columns that TALNORIO adds itself (Actualizaciones.vb, Maestro_Chofer.vb) are not here.
+-- The columns that TALNORIO adds itself (Actualizaciones.vb, Maestro_Chofer.vb) are not here; its
+-- inventory mail recipients (TALNORIOEmail, at the end) are the demo company's data.
 -- SACONF.NroSerial stays empty: the company has no host licence serial.
 
 -- ---- company, regions, taxes ----
@@ -511,4 +512,17 @@ INSERT INTO SAREPORTES (Nombre, Grupo, TipoDoc, Titulo, Consulta, Orden) VALUES 
 INSERT INTO SAREPORTES (Nombre, Grupo, TipoDoc, Titulo, Consulta, Orden) VALUES ('Traslado de Inventario', 'INVENTARIO', 'Traslado de inventario', 'TRASLADO DE INVENTARIO', @Opi, 'Codigo')
 INSERT INTO SAREPORTES (Nombre, Grupo, TipoDoc, Titulo, Consulta, Orden) VALUES ('Factura', 'VENTAS', 'Factura', 'FACTURA', @Fac, 'Linea')
 INSERT INTO SAREPORTES (Nombre, Grupo, TipoDoc, Titulo, Consulta, Orden) VALUES ('Nota de Entrega', 'VENTAS', 'Nota de entrega', 'NOTA DE ENTREGA', @Fac, 'Linea')
+GO
+
+-- ---- the add-on's inventory mail recipients ----
+-- TALNORIOEmail as Email_Installer.CrearTablaEmail creates it (the install keeps it when it exists):
+-- a saved stock count is mailed to Email, with a copy to CC1.
+CREATE TABLE TALNORIOEmail (
+    IdEmail INT IDENTITY(1,1) PRIMARY KEY NOT NULL,
+    Email   VARCHAR(60) DEFAULT('') NOT NULL,
+    CC1     VARCHAR(60) DEFAULT('') NOT NULL,
+    CC2     VARCHAR(60) DEFAULT('') NOT NULL,
+    CO1     VARCHAR(60) DEFAULT('') NOT NULL,
+    CO2     VARCHAR(60) DEFAULT('') NOT NULL)
+INSERT INTO TALNORIOEmail (Email, CC1) VALUES ('inventario@empresademo.local', 'gerencia@empresademo.local')
 GO
