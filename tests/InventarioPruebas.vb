@@ -228,10 +228,6 @@ Public Class InventarioPruebas
         End Try
     End Sub
 
-    Private Function Items(TipoOpi As String, NumeroD As String) As String()
-        Return Consultar("SELECT CodItem FROM SAITEMOPI WHERE TipoOpI='" & TipoOpi & "' AND NumeroD='" & NumeroD & "' ORDER BY CodItem").Rows.Cast(Of DataRow).Select(Function(R) CStr(R(0))).ToArray()
-    End Function
-
     <Fact>
     Public Sub UnaLineaBorradaNoQuedaEnElDocumentoEnEsperaNiEnElGuardado()
         Dim Antes = Existencia("A001", "01")
@@ -249,7 +245,7 @@ Public Class InventarioPruebas
                              F.ComboBox1.SelectedValue = "Q" : F.Button13.PerformClick()
                          End If
                      End Sub)
-            Assert.Equal({"B001"}, Items(Tipo, ControlZ.NumeroD))
+            Assert.Equal({"B001"}, Consultar("SELECT CodItem FROM SAITEMOPI WHERE TipoOpI='" & Tipo & "' AND NumeroD='" & ControlZ.NumeroD & "'").Rows.Cast(Of DataRow).Select(Function(R) CStr(R(0))))
         Next
         Assert.Equal(Antes, Existencia("A001", "01"))
     End Sub

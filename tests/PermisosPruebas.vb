@@ -101,12 +101,12 @@ Public Class PermisosPruebas
     End Function
 
     ''' <summary>Abre Form6 desde PerFormPpal, marca o desmarca con un clic la casilla de la estación y guarda.</summary>
-    Private Function MarcarIngresoGuardado(CodUsua As String) As Boolean
+    Private Function MarcarIngresoGuardado() As Boolean
         Dim Marcada As Boolean
         AlAbrir(Of Form6)(Sub(F)
                               Dim Fila = F.MultiData.Rows.Cast(Of DataGridViewRow).First(Function(R) R.Cells("Estacion").Value.ToString = Conex.Estacion)
                               Marcada = CBool(Fila.Cells("Resp").FormattedValue)
-                              Fila.Cells("CodUsua").Value = CodUsua
+                              Fila.Cells("CodUsua").Value = "ADMIN"
                               F.MultiData.CurrentCell = Fila.Cells("Resp")
                               GetType(DataGridViewCell).GetMethod("OnContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
                                   Invoke(Fila.Cells("Resp"), {New DataGridViewCellEventArgs(Fila.Cells("Resp").ColumnIndex, Fila.Index)})
@@ -124,9 +124,9 @@ Public Class PermisosPruebas
     Public Sub ElIngresoGuardadoDeUnaEstacionSeAsignaYSeQuita()
         Instalado()
         Consultar("UPDATE TALNORIOPerLog SET CodUsua='', Resp=0")
-        Assert.False(MarcarIngresoGuardado("ADMIN"))
+        Assert.False(MarcarIngresoGuardado())
         Assert.Equal("1 ADMIN", Permisologia.MostraPerLog())
-        Assert.True(MarcarIngresoGuardado("ADMIN"))
+        Assert.True(MarcarIngresoGuardado())
         Assert.Equal("0 ADMIN", Permisologia.MostraPerLog())
     End Sub
 
