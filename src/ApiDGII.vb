@@ -87,9 +87,9 @@ Module ApiDGII
         Dim Llave As String
         Dim MuestraConsulta As String = ""
         Dim Response_F As String = ""
-        Dim HttpWebResponse_E As Net.WebResponse
+        Dim HttpWebResponse_E As Net.WebResponse = Nothing
         Dim ResponseStream_E As System.IO.Stream
-        Dim ReaderResponse_F As System.IO.StreamReader
+        Dim ReaderResponse_F As System.IO.StreamReader = Nothing
         Dim ConsultaV_DET As String = ""
         Dim JObject_ENC As List(Of JToken)
         Dim Numdatos As Integer
@@ -138,11 +138,13 @@ Module ApiDGII
                     ConsultaV_DET = Token.Value.ToString()
                 End If
             Next
-            ' Stripping the brackets turns a one-element array into a single object that can
+            ' Taking the first element of an array gives a single object that can
             ' deserialize into DatosRncDet. An empty array leaves "" and falls into the not-found
             ' branch.
-            ConsultaV_DET = Replace(ConsultaV_DET, "[", "")
-            ConsultaV_DET = Replace(ConsultaV_DET, "]", "")
+            If ConsultaV_DET.TrimStart().StartsWith("[") Then
+                Dim ArrDet As JArray = JArray.Parse(ConsultaV_DET)
+                ConsultaV_DET = If(ArrDet.Count > 0, ArrDet(0).ToString(), "")
+            End If
             If ConsultaV_DET <> "" Then
                 ' The whole response is deserialized into the same class only to read its
                 ' top-level Status.
@@ -184,6 +186,13 @@ Module ApiDGII
                 MEX = "¡Llave DGII invalida!"
             End If
             Return "Error al consultar RNC" & vbNewLine & MEX
+        Finally
+            If ReaderResponse_F IsNot Nothing Then
+                ReaderResponse_F.Close()
+            End If
+            If HttpWebResponse_E IsNot Nothing Then
+                HttpWebResponse_E.Close()
+            End If
         End Try
     End Function
     Public Function ConsultarArchivo_RNC(ByRef RNC_F As String, ByVal Ruta_F As String) As String
@@ -217,13 +226,16 @@ Module ApiDGII
                     If line_f Is Nothing Then
                         Exit While
                     End If
-                    ' This is a substring match anywhere in the line. Only the first matching line
-                    ' is examined. If it does not have exactly 11 fields, the search still ends
-                    ' and nothing is found.
+                    ' Lines not containing the ID are skipped, and the first field must equal the ID.
+                    ' Only the first such line is examined. If it does not have exactly 11 fields,
+                    ' the search still ends and nothing is found.
                     If Not line_f.Contains(RNC_F) Then
                         Continue While
                     End If
                     Dim MyRegs() As String = Split(line_f, "|")
+                    If Trim(MyRegs(0)) <> RNC_F Then
+                        Continue While
+                    End If
                     If MyRegs.LongCount() = 11 Then
                         Dim RncC As String = Trim(MyRegs(0))
                         Dim RzSC As String = Trim(MyRegs(1))
