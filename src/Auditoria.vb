@@ -111,6 +111,8 @@ Module Auditoria
             MsgBox("Error al ejecutar Query MostrarAuditoria!", MsgBoxStyle.Exclamation, "Alerta de comando")
             ' Callers get Nothing on any failure and must check for it.
             Return Nothing
+        Finally
+            If (cnn.State = 1) Then cnn.Close()
         End Try
     End Function
 End Module
