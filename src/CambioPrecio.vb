@@ -123,27 +123,24 @@ Module CambioPrecio
                 DECLARE @SQLQry NVARCHAR(4000)
                 DECLARE @NameTable SYSNAME
                 DECLARE Cur_Prod CURSOR FOR
-                SELECT t.name AS table_name
+                SELECT t.name AS table_name, c.name AS column_name
                 FROM sys.tables AS t
                 INNER JOIN sys.columns c ON t.OBJECT_ID = c.OBJECT_ID
                 WHERE c.name IN('CodProd','CodItem')
                 ORDER BY T.Name
                 OPEN Cur_Prod 
                 FETCH NEXT FROM Cur_Prod 
-                INTO @NameTable 
+                INTO @NameTable, @NAMECOLU 
                 WHILE @@fetch_status = 0 
                 BEGIN
 				IF @NameTable='SACODBAR'
 				BEGIN
 				UPDATE SACODBAR SET CodAlte=@CODPRODN WHERE CodAlte=@CODPROD AND CodProd=@CODPROD
 				END;
-                SET @NAMECOLU=(SELECT c.name AS column_name FROM sys.tables AS t
-                INNER JOIN sys.columns c ON t.OBJECT_ID = c.OBJECT_ID
-                WHERE t.name=@NameTable AND c.name IN('CodProd','CodItem'))
                 SET @SQLQry=N'UPDATE ' + QUOTENAME(@NameTable) + N' SET ' + QUOTENAME(@NAMECOLU) + N'=@NUEVO WHERE ' + QUOTENAME(@NAMECOLU) + N'=@ACTUAL'
                 EXEC sp_executesql @SQLQry, N'@NUEVO VARCHAR(15), @ACTUAL VARCHAR(15)', @NUEVO=@CODPRODN, @ACTUAL=@CODPROD
                 FETCH NEXT FROM Cur_Prod 
-                INTO @NameTable 
+                INTO @NameTable, @NAMECOLU 
                 END;
                 CLOSE Cur_Prod 
                 DEALLOCATE Cur_Prod"
@@ -167,23 +164,20 @@ Module CambioPrecio
                 DECLARE @SQLQry NVARCHAR(4000)
                 DECLARE @NameTable SYSNAME
                 DECLARE Cur_Prod CURSOR FOR
-                SELECT t.name AS table_name
+                SELECT t.name AS table_name, c.name AS column_name
                 FROM sys.tables AS t
                 INNER JOIN sys.columns c ON t.OBJECT_ID = c.OBJECT_ID
                 WHERE c.name IN('CodServ','CodItem')
                 ORDER BY T.Name
                 OPEN Cur_Prod 
                 FETCH NEXT FROM Cur_Prod 
-                INTO @NameTable 
+                INTO @NameTable, @NAMECOLU 
                 WHILE @@fetch_status = 0 
                 BEGIN
-                SET @NAMECOLU=(SELECT c.name AS column_name FROM sys.tables AS t
-                INNER JOIN sys.columns c ON t.OBJECT_ID = c.OBJECT_ID
-                WHERE t.name=@NameTable AND c.name IN('CodServ','CodItem'))
                 SET @SQLQry=N'UPDATE ' + QUOTENAME(@NameTable) + N' SET ' + QUOTENAME(@NAMECOLU) + N'=@NUEVO WHERE ' + QUOTENAME(@NAMECOLU) + N'=@ACTUAL'
                 EXEC sp_executesql @SQLQry, N'@NUEVO VARCHAR(15), @ACTUAL VARCHAR(15)', @NUEVO=@CODSERVN, @ACTUAL=@CODSERV
                 FETCH NEXT FROM Cur_Prod 
-                INTO @NameTable 
+                INTO @NameTable, @NAMECOLU 
                 END;
                 CLOSE Cur_Prod 
                 DEALLOCATE Cur_Prod"

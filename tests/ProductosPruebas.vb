@@ -267,6 +267,8 @@ Public Class ProductosPruebas
         Dim F = Abrir()
         Crear(F, "PRBCODA", "PRODUCTO QUE CAMBIA DE CODIGO")
         Consultar("INSERT INTO SACODBAR (CodProd,CodAlte) VALUES ('PRBCODA','PRBBARRA')")
+        ' Una tabla con las dos columnas de código, CodProd y CodItem, las cambia ambas.
+        Consultar("CREATE TABLE PRBMOVIM (CodProd VARCHAR(15), CodItem VARCHAR(15)) INSERT INTO PRBMOVIM VALUES ('PRBCODA','PRBCODA')")
         Assert.Empty(Mensajes(Sub()
                                   Buscar(F, "PRBCODA")
                                   F.Button11.PerformClick()
@@ -276,6 +278,8 @@ Public Class ProductosPruebas
         Assert.Equal(0, Consultar("SELECT * FROM SAPROD WHERE CodProd='PRBCODA'").Rows.Count)
         Assert.Equal("PRODUCTO QUE CAMBIA DE CODIGO", Valor("SELECT Descrip FROM SAPROD WHERE CodProd='PRBCODB'"))
         Assert.Equal("PRBCODB", Valor("SELECT CodProd FROM SACODBAR WHERE CodAlte='PRBBARRA'"))
+        Assert.Equal(1, Consultar("SELECT * FROM PRBMOVIM WHERE CodProd='PRBCODB' AND CodItem='PRBCODB'").Rows.Count)
+        Consultar("DROP TABLE PRBMOVIM")
         Assert.Contains("Codigo: PRBCODA  a  PRBCODB", CStr(Valor("SELECT TOP 1 Caso FROM TALNORIOAudi WHERE NroDocAfect='PRBCODB' ORDER BY NroCaso DESC")))
         Cerrar(F)
     End Sub
