@@ -471,6 +471,10 @@ Module Conex
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar Instal", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
 #End Region
@@ -493,6 +497,10 @@ Module Conex
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar SACONF", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
     Public Function VerCampoSaconf(ByRef Nombre_Campo As String) As String
@@ -643,6 +651,8 @@ Module Conex
             My.Settings.MesCurso = Curso
             My.Settings.Save()
         End If
+        CampoTabla1.Close()
+        cnn.Close()
     End Sub
     Public Sub MostrarImagenEmpresa()
         Try
@@ -653,11 +663,17 @@ Module Conex
             If CampoTabla.Read() Then
                 Dim Imagen = CType(CampoTabla("Imagen"), Byte())
                 Using ms As New MemoryStream(Imagen)
-                    ImagEmp = Image.FromStream(ms)
+                    Using img As Image = Image.FromStream(ms)
+                        ImagEmp = New Bitmap(img)
+                    End Using
                 End Using
             End If
         Catch ex As Exception
             ImagEmp = Image.FromFile(LogoEmp)
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Sub
 #End Region
@@ -701,6 +717,8 @@ Module Conex
                     Else
                         Cadena = Nothing
                     End If
+                    ExisteDB.Close()
+                    cnnTemp.Close()
                 End If
             Else
                 Cadena = Nothing
@@ -710,6 +728,7 @@ Module Conex
             My.Settings.Save()
             'Ejecutamos datos de empresa activa
             If ConexionPrueba() Then
+                cnn.Close()
                 Dim DTActivo = MostrarSACONF()
                 'Version instalada
                 My.Settings.VerSaint = CInt(DTActivo.Rows(0).Item("IdVersion").ToString)
