@@ -57,6 +57,10 @@ END;"
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar Configuración", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
     ''' <summary>
