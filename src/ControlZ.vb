@@ -84,6 +84,8 @@ Module ControlZ
             MessageBox.Show(ex.Message, "Error al mostrar lista controlZ",
                     MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 
