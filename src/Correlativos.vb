@@ -134,6 +134,10 @@ EXEC (@QUERY)"
             MessageBox.Show(ex.Message, "Error al mostrar SACORRELSIS",
                 MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
 
