@@ -160,9 +160,9 @@ Module DocVentas
             PartesComp__F = "AND A.NroLineaC=0 "
         End If
         If VerSaldo0_F = 1 Then
-            ' This compares the stored Cantidad, while Saldo in the select multiplies component
+            ' This compares the same quantity as Saldo in the select, which multiplies component
             ' lines by CantMayor.
-            VerSaldo__F = "AND A.Cantidad>A.CantEnt "
+            VerSaldo__F = "AND CAST(IIF(A.NroLineaC>0,A.Cantidad*A.CantMayor,A.Cantidad) AS decimal(18,4))>A.CantEnt "
         End If
         If VerServ_F = 0 Then
             VerServ___F = "AND A.EsServ=0 "
