@@ -23,9 +23,9 @@ Partial Public Class Form15
         Button4.BackgroundImage = IMAG1
         Button8.BackgroundImage = IMAG2
         ' VerImpuestoXDefecto is expected to return code, rate and description separated by
-        ' spaces. Fewer than three parts throws here, and only the first word of the description
-        ' is kept.
-        Dim Rto() As String = Split(VerImpuestoXDefecto(), " ")
+        ' spaces. Fewer than three parts throws here, and the whole description after the second
+        ' space is kept.
+        Dim Rto() As String = Split(VerImpuestoXDefecto(), " ", 3)
         CODTAXxDEF = Rto(0)
         MTOTAXxDEF = Rto(1)
         DESTAXxDEF = Rto(2)
