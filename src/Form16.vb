@@ -251,6 +251,7 @@ Public Class Form16
         TextBox2.Text = "1,00"
         CheckBox1.Checked = False
         ComboBox1.Text = "Productos"
+        EsServ = ComboBox1.SelectedValue.ToString()
         Prender()
         If EsServ = 1 Then
             CheckBox1.Checked = False
@@ -265,6 +266,7 @@ Public Class Form16
             ' NroU holds the row being changed. Button1 and ComboBox1 reset it to empty for a new
             ' part.
             NroU = row.Cells("NroUnico").FormattedValue
+            EsServ = CStr(row.Cells("EsServ").FormattedValue)
             Prender()
             If EsServ = 1 Then
                 CheckBox1.Checked = False
@@ -354,11 +356,11 @@ Public Class Form16
     ''' Sums each part's cost into TotalCostoProdComp. With EsUnid "0", the chosen column is
     ''' multiplied by Cantidad. With EsUnid and EsEmpaque both "1", Costo is split by pack size:
     ''' CostPro 120, CantEmpaq 12, Cantidad 3 gives 30. The prices use the per-unit columns with no
-    ''' division. Any other mix adds 0. With no rows, the previous total is kept.
+    ''' division. Any other mix adds 0. With no rows, the total is 0.
     ''' </summary>
     Sub CalcularCostoProd()
+        TotalCostoProdComp = 0
         If MultiData.Rows.Count > 0 Then
-            TotalCostoProdComp = 0
             For Each row As DataGridViewRow In MultiData.Rows
                 Dim Total As Decimal = 0.0
                 Dim PrecioU As Decimal
