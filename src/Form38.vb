@@ -126,9 +126,14 @@ Public Class Form38
         DataUser.Columns("Descrip").Width = 220
     End Sub
     Private Sub DataUser_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles DataUser.CellFormatting
-        ' A fixed 6-point font keeps user rows small; a new Font is built for each formatted cell.
+        ' A fixed 6-point font keeps user rows small; the Font is built once and reused for every cell.
         Dim s As Integer = 6
-        e.CellStyle.Font = New Drawing.Font(e.CellStyle.Font.Name, s, FontStyle.Regular)
+        If FuenteUser Is Nothing Then FuenteUser = New Drawing.Font(e.CellStyle.Font.Name, s, FontStyle.Regular)
+        e.CellStyle.Font = FuenteUser
+    End Sub
+    Private FuenteUser As Drawing.Font
+    Private Sub Form38_Disposed(sender As Object, e As EventArgs) Handles MyBase.Disposed
+        If FuenteUser IsNot Nothing Then FuenteUser.Dispose() : FuenteUser = Nothing
     End Sub
     ''' <summary>
     ''' Keeps Label6 the same width as Label5 and 22 px below it, growing up to 50 px tall. With
