@@ -73,24 +73,27 @@ Public Class Form42
                 Using FlujoEntrada As Stream = Resp.GetResponseStream()
                     Using FlujoSalida As New FileStream(Archivo, FileMode.Create)
 
-                        ' VB array bounds are inclusive, so this holds 6001 bytes and one read
-                        ' never passes 6005, the bar's Maximum.
+                        ' VB array bounds are inclusive, so this holds 6001 bytes.
                         Dim buff As Byte() = New Byte(Total) {}
                         Dim c As Integer = 0
+                        Dim Leido As Long = 0
                         Do
                             ' The copy runs on the UI thread, so the controls repaint only through
                             ' these explicit Refresh calls.
                             PictureBox1.Refresh()
                             TEXTO1.Refresh()
-                            TEXTO1.Text = CInt(c) & "Byte  Descargando archivo espere un momento por favor. . ."
+                            TEXTO1.Text = Leido & "Byte  Descargando archivo espere un momento por favor. . ."
                             ' Read returns 0 only at end of stream; the zero-length Write that
                             ' follows does nothing and the loop then ends.
                             c = FlujoEntrada.Read(buff, 0, buff.Length)
                             FlujoSalida.Write(buff, 0, c)
+                            Leido += c
 
-                            ' The bar shows the size of the last read, not the running total, so
-                            ' it drops to 0 on the final pass before being set to Total.
-                            ProgressBar.Value = c
+                            ' The bar shows the running total scaled to Total when the server
+                            ' reports the length; it is set to Total once the copy ends.
+                            If Resp.ContentLength > 0 Then
+                                ProgressBar.Value = CInt(Math.Min(Leido * Total \ Resp.ContentLength, Total))
+                            End If
                         Loop While c <> 0
 
                         FlujoEntrada.Close()
