@@ -187,7 +187,7 @@ Module Instalacion
     End Sub
     ''' <summary>
     ''' Files are created only when missing, so running setup again keeps existing images and the
-    ''' copied DLL. All exceptions are swallowed, so a failing step silently skips the ones after
+    ''' copied DLL. Any exception is shown to the user, and a failing step skips the ones after
     ''' it.
     ''' </summary>
     Public Sub CrearDirectorios()
@@ -218,11 +218,11 @@ Module Instalacion
             ' The copy runs only when no file exists at the target, so an existing copy is never
             ' replaced.
             If Not File.Exists("C:\SOLDANEX\PrnReports.dll") Then
-                File.Copy(Application.StartupPath + "\PrnReports.dll", "C:\SOLDANEX\PrnReports.dll")
+                File.Copy(Path.Combine(Application.StartupPath, "PrnReports.dll"), "C:\SOLDANEX\PrnReports.dll")
             End If
             Reportes.CrearDierctDllReport()
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "Error Instalando", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
     ''' <summary>
@@ -249,10 +249,10 @@ Module Instalacion
                             End If
                         End If
                     Next
-                    ' Only the first three collected digits are compared. With the current version
+                    ' All collected digits are compared. With the current version
                     ' at 125, a folder that yields 123 is deleted with all its contents. A folder
                     ' path with no digits makes CInt throw and ends the scan.
-                    If CInt(Mid(version, 1, 3)) < NumVersion Then My.Computer.FileSystem.DeleteDirectory(item, FileIO.DeleteDirectoryOption.DeleteAllContents)
+                    If CInt(version) < NumVersion Then My.Computer.FileSystem.DeleteDirectory(item, FileIO.DeleteDirectoryOption.DeleteAllContents)
                     ' Cleared for each folder, since digits would otherwise carry over from the
                     ' previous path.
                     version = ""

@@ -198,6 +198,8 @@ Friend Module Ayudantes
     Public Sub Instalado()
         Servidor()
         If Instalada Then Exit Sub
+        ' La instalación copia PrnReports.dll de la carpeta del programa, donde la deja su compilación.
+        File.Copy(GetType(PrnReports.VisorReporte).Assembly.Location, Path.Combine(Application.StartupPath, "PrnReports.dll"), True)
         Dim Errores = Mensajes(Sub() Instalacion.Programar(New ProgressBar(), New Label(), New Panel()))
         If Errores.Count > 0 Then Throw New Exception("La instalación mostró: " & String.Join(" | ", Errores))
         Instalada = True
