@@ -578,6 +578,7 @@ DELETE FROM SAITEMOPI WHERE TipoOpi=@TipoOpi AND NumeroD IN(" & NumerosD & ");"
                 ESSERV = ValorNumSQL(RW("EsServ").ToString) : ESUNID = ValorNumSQL(RW("EsUnid").ToString) : ESPESA = RW("EsPesa").ToString : ESEXENTO = ValorNumSQL(RW("EsExento").ToString) :
                     DESLOTE = ValorNumSQL(RW("DEsLote").ToString) : DESERIE = ValorNumSQL(RW("DEsSeri").ToString) : EMPAQ = RW("EsEmpaque").ToString
                 CANTEMPAQ = ValorNumSQL(Replace(RW("CantEmpaq").ToString(), ",", ".")) : CANTEMPAQ = If(CDec(RW("CantEmpaq")) = 0, 1, CANTEMPAQ)
+                SQL1 = ""
                 If ESSERV = "0" Then 'SI ES PRODUCTO
                     If TipoOpi = "O" Or TipoOpi = "P" Then
                         SQL1 = "
@@ -709,7 +710,7 @@ IF NOT EXISTS(SELECT TOP 1 * FROM SAOPEI WITH (NOLOCK) WHERE (CodSucu=@CODSUCU) 
                             Signo,Autori,Respon,UsoMat,FechaE,FechaV,FechaT,CodOper)
                     VALUES (@CODSUCU,'" & TipoOpi & "',@NUMEROD,'" & CodEsta & "','" & CodUsua & "','" & CodUbic & "','" & CodUbic2 & "',
                             @SIGNO,'" & APROBADOR & "','" & RESPONSABLE & "','" & USOMAT & "','" & Fecha & "','" & Fecha & "','" & Fecha & "','" & CodOper & "')
-        SET @NROUNICO=IDENT_CURRENT('SAOPEI')
+        SET @NROUNICO=SCOPE_IDENTITY()
         SET @NUMERRORS=@NUMERRORS+@@ERROR;
 ---------------------------------------------------------------------------------------------------------------------------------------------------" & SQLITM & "
         UPDATE SAOPEI SET 
