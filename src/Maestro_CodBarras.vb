@@ -50,8 +50,8 @@ Module Maestro_CodBarras
                     "DECLARE @CodItem VARCHAR(20)" & vbCrLf &
                     "SET @CodProd=@P_CodProd" & vbCrLf &
                     "SET @CodAlte=@P_CodAlte" & vbCrLf &
-                    "SET @CodItem=(SELECT TOP 1 CodProd FROM SACODBAR WITH (NOLOCK) WHERE CodAlte=@CodAlte)" & vbCrLf &
-                    "    IF NOT EXISTS(SELECT TOP 1 * FROM SACODBAR WITH (NOLOCK) WHERE CodAlte=@CodAlte)" & vbCrLf &
+                    "SET @CodItem=(SELECT TOP 1 CodProd FROM SACODBAR WITH (UPDLOCK, HOLDLOCK) WHERE CodAlte=@CodAlte)" & vbCrLf &
+                    "    IF NOT EXISTS(SELECT TOP 1 * FROM SACODBAR WITH (UPDLOCK, HOLDLOCK) WHERE CodAlte=@CodAlte)" & vbCrLf &
                     "        BEGIN" & vbCrLf &
                     "            INSERT SACODBAR (CodProd,CodAlte) VALUES (@CodProd,@CodAlte)" & vbCrLf &
                     "            SET @NUMERRORS=@NUMERRORS+@@ERROR;" & vbCrLf &
