@@ -119,12 +119,13 @@ WHERE A.CodProd=@CodProd")
         If CodItrem_F <> "" Then
             Dim PartesDT As New DataTable
             PartesDT = MostrarPartesCompuesto(CodItrem_F)
-            If PartesDT.Rows.Count > 0 Then
+            If PartesDT IsNot Nothing AndAlso PartesDT.Rows.Count > 0 Then
                 For Each row As DataRow In PartesDT.Rows
                     Dim TotalCalc As Decimal = 0
                     Dim TipoCosto = row("TipoCosto").ToString
                     Dim EsEmpaque = row("EsEmpaque").ToString
                     Dim Unidad = row("EsUnid").ToString
+                    If IsDBNull(row("CantEmpaq")) Then Continue For
                     Dim CantEmpaqParte As Decimal = row("CantEmpaq")
                     Dim CantParte As Decimal = row("Cantidad")
                     ' A CantEmpaq of 0 (including services) is treated as 1, so the package-cost
