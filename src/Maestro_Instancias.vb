@@ -147,7 +147,7 @@ SELECT @NUMERRORS AS ERROR, ISNULL(@CANTPROD,0)+ISNULL(@CANTSERV,0) AS CantItems
                                             EsServ_F As Integer, Prefijo_F As String, ValueInt_F As Integer, LenCorrel_F As Integer) As String
         Conexion()
         Dim resultado As String = ""
-        ' An empty @CodInst inserts a new row and takes its code from IDENT_CURRENT; otherwise the
+        ' An empty @CodInst inserts a new row and takes its code from SCOPE_IDENTITY; otherwise the
         ' row is updated and TipoIns and InsPadre stay untouched. Default SARGOCAT rows are seeded
         ' only for new rows with TipoIns 0. These are TipoRgo 0, 1 and 2 with NroUnico 0–3, plus
         ' TipoRgo 5 with NroUnico 1–5: 17 keys in all, each left with Monto 0. Under TipoRgo 5,
@@ -190,7 +190,7 @@ IF @CodInst=''
         INSERT INTO SAINSTA(Descrip,TipoIns,Descto,DEsComp,DEsSeri,DEsLote,DEsCorrel,DigitosC,Prefijo,ValueInt,LenCorrel,InsPadre) 
                     VALUES (@descrip,@TipoIns,0,@DEsComp,@DEsSeri,@DEsLote,@DEsCorrel,@DigitosC,@Prefijo,@ValueInt,@LenCorrel,@InsPadre)
         SET @NUMERRORS=@NUMERRORS+@@ERROR
-        SET @NROCODINSTA=IDENT_CURRENT('SAINSTA')
+        SET @NROCODINSTA=SCOPE_IDENTITY()
     END
 ELSE
     BEGIN
@@ -313,6 +313,8 @@ IF NOT EXISTS(SELECT TOP 1 * FROM SARGOCAT WITH (NOLOCK) WHERE (CodInst=@CodInst
 ELSE 
     UPDATE SARGOCAT WITH (ROWLOCK) SET [Desde]=1.00,[Hasta]=0.00,[Monto]=0.00 WHERE (CodInst=@CodInst) And (TipoRgo=5) And (NroUnico=5)
 END;
+
+IF @CodInst='' SET @CodInst=@NROCODINSTA
 
 IF @NUMERRORS>0
     ROLLBACK TRANSACTION UPDCATEGORIA;
