@@ -276,6 +276,8 @@ EXEC sp_executesql @QUERY, N'@CodTran VARCHAR(MAX), @Filtro VARCHAR(MAX)', @CodT
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al mostrar transportes", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
     Public Sub GuardarTransporte(ByRef CodTran_F As String)
@@ -505,6 +507,8 @@ DELETE FROM TALNORIOBarTrans WHERE CodTran NOT IN(SELECT CodTran FROM SATRAN);"
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al mostrar TALNORIOBarTrans", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
     ''' <summary>
