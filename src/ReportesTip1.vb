@@ -32,14 +32,16 @@ Public Class ReportesTip1
     End Sub
 
     Public Sub ReportCorreo()
-        Panel2.Visible = True
-        ' These controls stay disabled until RunWorkerCompleted re-enables them, so no other
-        ' output and no closing can start mid-export.
-        Btn_Email.Enabled = False
-        Btn_Pantalla.Enabled = False
-        Btn_Imprimir.Enabled = False
-        Btn_Pdf.Enabled = False
-        PictureBox4.Enabled = False
+        Me.Invoke(New MethodInvoker(Sub()
+                                        Panel2.Visible = True
+                                        ' These controls stay disabled until RunWorkerCompleted re-enables them, so no other
+                                        ' output and no closing can start mid-export.
+                                        Btn_Email.Enabled = False
+                                        Btn_Pantalla.Enabled = False
+                                        Btn_Imprimir.Enabled = False
+                                        Btn_Pdf.Enabled = False
+                                        PictureBox4.Enabled = False
+                                    End Sub))
 
         My.Computer.FileSystem.CreateDirectory(RutReportEmail)
         ' Every existing PDF in the folder is deleted first, so after the export it holds only
@@ -78,6 +80,7 @@ Public Class ReportesTip1
     Private Sub Btn_Email_Click(sender As Object, e As EventArgs) Handles Btn_Email.Click
         ' RunWorkerAsync throws if the worker is still busy; ReportCorreo disables Btn_Email at
         ' its start to block a second click while the attachment is built.
+        If BackgroundWorker1.IsBusy Then Return
         BackgroundWorker1.RunWorkerAsync()
     End Sub
 
@@ -139,6 +142,11 @@ Public Class ReportesTip1
         Btn_Pdf.Enabled = True
         PictureBox4.Enabled = True
         MultiCorreo = ""
+
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message, MsgBoxStyle.Critical)
+            Return
+        End If
 
         ReportesEmail.ShowDialog()
         ReportesEmail.Close()
