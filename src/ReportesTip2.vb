@@ -11,6 +11,7 @@ Public Class ReportesTip2
 
 
     Dim PuedeBorrar As String
+    Dim FuenteCelda As Font
 
     Private Sub ReportesTip2_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Application.CurrentCulture = New System.Globalization.CultureInfo("es-ES")
@@ -104,7 +105,8 @@ Public Class ReportesTip2
 
     End Sub
     Private Sub DataProv_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles MultiData.CellFormatting
-        e.CellStyle.Font = New Font(e.CellStyle.Font.Name, 8, FontStyle.Regular)
+        If FuenteCelda Is Nothing Then FuenteCelda = New Font(e.CellStyle.Font.Name, 8, FontStyle.Regular)
+        e.CellStyle.Font = FuenteCelda
 
     End Sub
 
@@ -257,19 +259,21 @@ Public Class ReportesTip2
 
     End Sub
     Public Sub ReportCorreo()
-        Btn_Email.Enabled = False
-        Btn_Pantalla.Enabled = False
-        Btn_Imprimir.Enabled = False
-        Btn_Pdf.Enabled = False
-        PictureBox4.Enabled = False
-        Btn_Borrar.Enabled = False
-        MultiData.Enabled = False
-        PictureBox1.Enabled = False
-        ComboBox1.Enabled = False
-        TextBox1.Enabled = False
-        DateTimePicker1.Enabled = False
-        DateTimePicker2.Enabled = False
-        Label1.Enabled = False
+        Me.Invoke(New MethodInvoker(Sub()
+                                        Btn_Email.Enabled = False
+                                        Btn_Pantalla.Enabled = False
+                                        Btn_Imprimir.Enabled = False
+                                        Btn_Pdf.Enabled = False
+                                        PictureBox4.Enabled = False
+                                        Btn_Borrar.Enabled = False
+                                        MultiData.Enabled = False
+                                        PictureBox1.Enabled = False
+                                        ComboBox1.Enabled = False
+                                        TextBox1.Enabled = False
+                                        DateTimePicker1.Enabled = False
+                                        DateTimePicker2.Enabled = False
+                                        Label1.Enabled = False
+                                    End Sub))
 
         My.Computer.FileSystem.CreateDirectory(Reportes.RutReportEmail)
 
@@ -303,7 +307,7 @@ Public Class ReportesTip2
         BuscarFiltro()
     End Sub
     Private Sub Btn_Email_Click(sender As Object, e As EventArgs) Handles Btn_Email.Click
-
+        If BackgroundWorker1.IsBusy Then Exit Sub
         If MultiData.Rows.Count > 0 Then
             Panel2.Visible = True
             Panel2.Refresh()
@@ -394,6 +398,10 @@ Public Class ReportesTip2
         DateTimePicker1.Enabled = True
         DateTimePicker2.Enabled = True
         Label1.Enabled = True
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message, MsgBoxStyle.Critical)
+            Exit Sub
+        End If
         Email_Installer.MultiCorreo = My.Settings.EmailUsua
         ReportesEmail.ShowDialog()
         ReportesEmail.Close()
