@@ -39,24 +39,28 @@ Public Class ReportesTip3
         End If
     End Sub
     Sub ReportCorreo()
-        Panel2.Visible = True
-        Btn_Email.Enabled = False
-        Btn_Pantalla.Enabled = False
-        Btn_Imprimir.Enabled = False
-        Btn_Pdf.Enabled = False
-        PictureBox4.Enabled = False
+        Me.Invoke(New MethodInvoker(Sub()
+                                        Panel2.Visible = True
+                                        Btn_Email.Enabled = False
+                                        Btn_Pantalla.Enabled = False
+                                        Btn_Imprimir.Enabled = False
+                                        Btn_Pdf.Enabled = False
+                                        PictureBox4.Enabled = False
+                                    End Sub))
 
         My.Computer.FileSystem.CreateDirectory(Reportes.RutReportEmail)
         Dim TxtLogin() As String = IO.Directory.GetFiles(Reportes.RutReportEmail, "*.pdf")
         For Each G As String In TxtLogin
             File.Delete(G)
         Next
-        Dim NomDoc As String
-        Config()
-        NomDoc = TextBox1.Text
-        If TextBox1.Text <> TextBox2.Text Then
-            NomDoc = TextBox1.Text & "_a_" & TextBox2.Text
-        End If
+        Dim NomDoc As String = ""
+        Me.Invoke(New MethodInvoker(Sub()
+                                        Config()
+                                        NomDoc = TextBox1.Text
+                                        If TextBox1.Text <> TextBox2.Text Then
+                                            NomDoc = TextBox1.Text & "_a_" & TextBox2.Text
+                                        End If
+                                    End Sub))
         Reportes.RutaPrimerDoc = Reportes.RutReportEmail & Reportes.RepNombre & " Nro " & NomDoc & ".pdf"
         Reportes.ImprimirRPT("0", Reportes.RepNombre, Reportes.RutaPrimerDoc, "1", ":SiDetalle,:SiConsolidado,TipoDoc,NumeroD,NumeroD", "'" & Det & "','" & Con & "','" & Reportes.RepTipoDoc & "','" & NroD1 & "','" & NroD2 & "'", "=,=,=,>=,<=", "PDF")
 
@@ -78,6 +82,7 @@ Public Class ReportesTip3
     End Sub
 
     Private Sub Btn_Email_Click(sender As Object, e As EventArgs) Handles Btn_Email.Click
+        If BackgroundWorker1.IsBusy Then Exit Sub
         BackgroundWorker1.RunWorkerAsync()
 
     End Sub
@@ -137,6 +142,10 @@ Public Class ReportesTip3
         Btn_Imprimir.Enabled = True
         Btn_Pdf.Enabled = True
         PictureBox4.Enabled = True
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message, MsgBoxStyle.Critical)
+            Exit Sub
+        End If
         Email_Installer.MultiCorreo = ""
         My.Forms.ReportesEmail.ShowDialog()
         My.Forms.ReportesEmail.Close()
