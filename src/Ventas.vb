@@ -167,7 +167,6 @@ DECLARE @NUMEROD VARCHAR(20),
         @NROLINEAC INT;
 IF EXISTS(SELECT * FROM INSERTED WHERE TipoFac IN('A','C'))
     BEGIN
-        SELECT TOP 1 @NUMEROD=NumeroD,@TIPOFAC=TipoFac,@NROLINEA=NroLinea,@NROLINEAC=NroLineaC FROM INSERTED   
             UPDATE A SET A.PesoTALNORIO =
                 ISNULL(CASE 
                 WHEN A.EsServ=0 AND A.EsPesa=1 THEN A.Cantidad
@@ -175,12 +174,15 @@ IF EXISTS(SELECT * FROM INSERTED WHERE TipoFac IN('A','C'))
                 WHEN A.EsServ=0 AND A.EsPesa=0 AND A.EsUnid=1 THEN (B.Peso/IIF(ISNULL(B.CantEmpaq,0)=0,1,B.CantEmpaq))*A.Cantidad
                 END,0)
                 FROM SAITEMFAC A 
+                INNER JOIN INSERTED I ON I.NumeroD=A.NumeroD AND I.TipoFac=A.TipoFac AND I.NroLinea=A.NroLinea
+                    AND (I.NroLineaC=A.NroLineaC OR (I.NroLineaC IS NULL AND A.NroLineaC IS NULL))
                 LEFT JOIN SAPROD B WITH (NOLOCK) ON A.CodItem = B.CodProd
-            WHERE A.NumeroD=@NUMEROD AND A.TipoFac=@TIPOFAC AND NroLinea=NROLINEA AND NroLineaC=NROLINEAC
+            WHERE I.TipoFac IN('A','C')
 
-            UPDATE SAFACT SET PesoTALNORIO=
-                (SELECT SUM(PesoTALNORIO) FROM SAITEMFAC WITH (NOLOCK) WHERE NumeroD=@NUMEROD AND TipoFac=@TIPOFAC)
-            WHERE NumeroD=@NUMEROD AND TipoFac=@TIPOFAC
+            UPDATE F SET PesoTALNORIO=
+                (SELECT SUM(PesoTALNORIO) FROM SAITEMFAC WITH (NOLOCK) WHERE NumeroD=F.NumeroD AND TipoFac=F.TipoFac)
+            FROM SAFACT F
+            WHERE EXISTS(SELECT * FROM INSERTED I WHERE I.NumeroD=F.NumeroD AND I.TipoFac=F.TipoFac AND I.TipoFac IN('A','C'))
     END;"
         Dim e_Query As New SqlCommand(sQuery, cnn)
         Dim TimeCom As Integer = 1800
@@ -250,7 +252,7 @@ BEGIN
     FROM (SELECT SUM(EXISTEN)  AS EXISTEN, 
                  SUM(EXUNIDAD) AS EXUNIDAD 
             FROM SAEXIS WITH (NOLOCK)
-           WHERE (CODSUCU=@CODSUCU) AND (CODPROD=@CODPROD)) AS EX 
+           WHERE (CODPROD=@CODPROD)) AS EX 
    WHERE (CodProd=@CodProd);
 END;"
         Dim eQuery As New SqlCommand(bQuery, cnn)

@@ -176,6 +176,7 @@ Public Class ProductosPruebas
     Public Sub CambiarLaExistenciaAjustaLaDelDeposito()
         Dim F = Abrir()
         Dim Exis As DataRow = Consultar("SELECT TOP 1 CodProd,CodUbic,Existen FROM SAEXIS ORDER BY CodProd,CodUbic").Rows(0)
+        Consultar("INSERT INTO SAEXIS (CodSucu,CodProd,CodUbic,Existen) VALUES ('00001','" & Exis("CodProd").ToString & "','09',7)")
         Assert.Empty(Mensajes(Sub()
                                   F.ComboBox3.SelectedValue = Exis("CodUbic").ToString
                                   Buscar(F, Exis("CodProd").ToString)
@@ -183,6 +184,10 @@ Public Class ProductosPruebas
                                   F.Button2.PerformClick()
                               End Sub))
         Assert.Equal(CDec(Exis("Existen")) + 5, CDec(Valor("SELECT Existen FROM SAEXIS WHERE CodProd='" & Exis("CodProd").ToString & "' AND CodUbic='" & Exis("CodUbic").ToString & "'")))
+        ' La existencia del producto suma la de todas las sucursales, también la que no se movió.
+        Assert.Equal(CDec(Valor("SELECT SUM(Existen) FROM SAEXIS WHERE CodProd='" & Exis("CodProd").ToString & "'")),
+                     CDec(Valor("SELECT Existen FROM SAPROD WHERE CodProd='" & Exis("CodProd").ToString & "'")))
+        Consultar("DELETE FROM SAEXIS WHERE CodSucu='00001'")
         Cerrar(F)
     End Sub
 
