@@ -146,7 +146,9 @@ Module Visor
                 Dim bytes() As Byte = dr("Imagen")
 
                 Using ms As New IO.MemoryStream(bytes)
-                    ImagProd = Image.FromStream(ms)
+                    Using img As Image = Image.FromStream(ms)
+                        ImagProd = New Bitmap(img)
+                    End Using
 
                 End Using
 
@@ -154,6 +156,8 @@ Module Visor
         Catch ex As Exception
 
             ImagProd = Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
 
     End Sub
@@ -253,6 +257,8 @@ Module Visor
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al ejecutar Query MostrarVisorProd (Mod Visor)", MessageBoxButtons.OK, MessageBoxIcon.Error)
             MostrarVisorProd = Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 
@@ -276,6 +282,8 @@ Module Visor
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al ejecutar Query Mostrar TALNORIOVisorProd (Mod Visor)", MessageBoxButtons.OK, MessageBoxIcon.Error)
             MostrarTALNORIOVisorProd = Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 
@@ -299,6 +307,8 @@ Module Visor
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al ejecutar Query Mostrar TALNORIOVisorProd (Mod Visor)", MessageBoxButtons.OK, MessageBoxIcon.Error)
             MostrarTALNORIOVisorProdFiltro = Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 
@@ -325,6 +335,8 @@ Module Visor
             BuscarCodProd = CodProd
         Catch ex As Exception
             BuscarCodProd = Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
 
     End Function
@@ -354,6 +366,8 @@ Module Visor
         Catch ex As Exception
 
             BuscarCodProdGeneral = Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
 
     End Function
