@@ -2,6 +2,7 @@ Imports System.ComponentModel
 Public Class Form7
 
     Dim ModCantGrilla As Boolean
+    Dim FuenteItem, FuenteCant As Font
 
     Private Sub Form7_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Must run before anything formats or converts numbers. The Format(..., "####0.####")
@@ -206,10 +207,12 @@ Public Class Form7
     End Sub
 
     Private Sub DataItem_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles DataItem.CellFormatting
-        e.CellStyle.Font = New Font(e.CellStyle.Font.Name, 7, FontStyle.Regular)
+        If FuenteItem Is Nothing Then FuenteItem = New Font(e.CellStyle.Font.Name, 7, FontStyle.Regular)
+        e.CellStyle.Font = FuenteItem
 
         If DataItem.Columns(e.ColumnIndex).Name.ToString = "Cant" Then
-            e.CellStyle.Font = New Font(e.CellStyle.Font.Name, 9, FontStyle.Bold)
+            If FuenteCant Is Nothing Then FuenteCant = New Font(e.CellStyle.Font.Name, 9, FontStyle.Bold)
+            e.CellStyle.Font = FuenteCant
         End If
 
     End Sub
