@@ -664,7 +664,7 @@ Module Despacho
         If CantItemI > 0 Then SqlCab = "INSERT INTO TALNORIODespaHist(IdDesp,IdDespFac,IdDespFacItem,TipoDoc,NumeroD,TipoFac,NumeroF,CodItem,Descrip,NroLinea,NroLineaC,
 						 Unidad,CantFac,CantEnt,CantDev,Saldo,CodUsua,CodResp,EsUnid,DEsLote,DEsSeri,DEsComp,TPeso,FechaT,FechaD,FechaF,FechaE,FechaR,StatusDesp) VALUES " & SQLDETALLEHIST & " 
                          SET @NUMERRORS=@NUMERRORS+@@ERROR;
-                         SET @IDHISTORICO=IDENT_CURRENT('TALNORIODespaHist')
+                         SET @IDHISTORICO=SCOPE_IDENTITY()
                          SET @NUMERRORS=@NUMERRORS+@@ERROR; " & SQLDETALLEF
 
         SQLDETALLE = "SET TRANSACTION ISOLATION LEVEL SERIALIZABLE
@@ -856,7 +856,7 @@ SET @NUMERRORS=0;
         INSERT INTO TALNORIODespa (TipoDoc,NumeroD,Descrip,CodZona,CodEsta,CodOper,CodUsua,CodResp,CodTran,CodChof,StatusDesp,FechaT,FechaD,Coment)
     			  VALUES (@TipoDoc,@NumeroD,'" & Descrip_Doc & "','" & CodZona_Doc & "','" & CodEsta_Doc & "','" & CodOper_Doc & "','" & CodUsua_Doc & "','" & CodResp_Doc & "','" & CodTran_Doc & "','" & CodChof_Doc & "','" & StatusDesp_Doc & "'," & FechaT_Doc & ",'" & FechaD_Doc & "',@ComentDesp);
     					      SET @NUMERRORS=@NUMERRORS+@@ERROR;
-                              SET @NroIDDESP=IDENT_CURRENT('TALNORIODespa')
+                              SET @NroIDDESP=SCOPE_IDENTITY()
 ------------------------------------------------------------------------------------------------------------------------------------
         INSERT INTO TALNORIODespaFac (IdDesp,TipoDoc,NumeroD,TipoFac,NumeroF,Descrip,NroLineaF,
                                  CodOper,CodUsua,CodResp,CodVend,CodClie,Direc1,Direc2,Telef,StatusDesp,
@@ -1140,7 +1140,7 @@ SELECT @NUMERRORS AS ERROR, ISNULL(@NumeroD,'') AS NUMEROD, ISNULL(@NroIDDESP, 0
                            " & TPesoD_F & "," & MtoT_F & "," & MtoTax_F & "," & Fletes_F & "," & TGravable_F & "," & TExento_F & "," & TDescto_F & "," & Contado_F & "," & Credito_F & "," & TotalPrd_F & "," & TotalSrv_F & ",
                            GETDATE(),'" & FechaD_Doc & "','" & FechaE_F & "','" & FechaD_Doc & "',@ComentF" & Fila.Index & ")
                            SET @NUMERRORS=@NUMERRORS+@@ERROR;
-                           SET @NroIdDespFac=IDENT_CURRENT('TALNORIODespaFac')
+                           SET @NroIdDespFac=SCOPE_IDENTITY()
                            EXEC SP_ADM_ACT_FECHAV_VENTAS_TALNORIO '" & NumeroF_F & "','" & TipoFac_F & "','" & FechaD_Doc & "'
                            SET @NUMERRORS=@NUMERRORS+@@ERROR;"
             SQLDESPAFAC &= vbNewLine & SQPUNTERO
@@ -1222,7 +1222,7 @@ SELECT @NUMERRORS AS ERROR, ISNULL(@NumeroD,'') AS NUMEROD, ISNULL(@NroIDDESP, 0
                                  " & Cantidad_F & "," & Cant_F & "," & Saldo_F & ",'" & CodU_F & "','" & CodUsua_Doc & "','" & Estatus_F & "',
                                  " & TPeso & "," & TotalItem & "," & MtoTax_F_I & "," & Precio_F & ",GETDATE(),'" & FechaD_Doc & "','" & FechaE_F_I & "',@ComentI" & Fila.Index & ")
                                  SET @NUMERRORS=@NUMERRORS+@@ERROR;
-                                 SET @NroIdDespFacItem=IDENT_CURRENT('TALNORIODespaFacItem')
+                                 SET @NroIdDespFacItem=SCOPE_IDENTITY()
 ---------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------
     INSERT INTO TALNORIODespaHist(IdDesp,IdDespFac,IdDespFacItem,TipoDoc,NumeroD,TipoFac,NumeroF,CodItem,Descrip,NroLinea,NroLineaC,
 					     Unidad,CantFac,CantEnt,Saldo,CodUsua,CodResp,EsUnid,DEsLote,DEsSeri,DEsComp,TPeso,FechaT,FechaD,FechaE,FechaF,
@@ -1231,7 +1231,7 @@ SELECT @NUMERRORS AS ERROR, ISNULL(@NumeroD,'') AS NUMEROD, ISNULL(@NroIDDESP, 0
                             '" & Unidad_F & "'," & Cantidad_F & "," & Cant_F & "," & Saldo_F & ",'" & CodU_F & "','" & CodUsua_Doc & "'," & EsUni_F & "," & DesLote_F & "," & DesSeri_F & "," & DesComp_F & "," & TPeso & ",GETDATE(),'" & FechaD_Doc & "','" & FechaD_Doc & "','" & FechaE_F_I & "',
                             '" & Maestro_Chofer.CodChof & "','" & CodClie_F & "','" & Maestro_Transporte.CodTran & "')
                              SET @NUMERRORS=@NUMERRORS+@@ERROR;
-                             SET @NroIdDespHist=IDENT_CURRENT('TALNORIODespaHist')
+                             SET @NroIdDespHist=SCOPE_IDENTITY()
                              SET @NUMERRORS=@NUMERRORS+@@ERROR;   
 ---------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------                                 
     UPDATE SAITEMFAC SET CantEnt=" & CantEnt_F & " WHERE NumeroD='" & NNumeroF_F & "' AND TipoFac='" & NTipoFac_F & "' AND NroLinea=" & NroLinea_F & " AND NroLineaC=" & NroLineaC_F & "
@@ -1287,7 +1287,7 @@ SET @EsServConf=(SELECT TOP 1 EsServ FROM TALNORIOConfig WHERE IdConf=1);
         INSERT INTO TALNORIODespa (TipoDoc,NumeroD,Descrip,CodZona,CodEsta,CodOper,CodUsua,CodResp,CodTran,CodChof,StatusDesp,FechaT,FechaD,Coment)
     			  VALUES (@TipoDoc,@NumeroD,'" & Descrip_Doc & "','" & CodZona_Doc & "','" & CodEsta_Doc & "','" & CodOper_Doc & "','" & CodUsua_Doc & "','" & CodResp_Doc & "','" & CodTran_Doc & "','" & CodChof_Doc & "','" & StatusDesp_Doc & "',GETDATE(),'" & FechaD_Doc & "',@ComentDesp);
     					      SET @NUMERRORS=@NUMERRORS+@@ERROR;
-                              SET @NroIdDesp=IDENT_CURRENT('TALNORIODespa')" & SQLDESPAFAC & SQLDESPAFACITEM & SQLESTATUSFAC & "
+                              SET @NroIdDesp=SCOPE_IDENTITY()" & SQLDESPAFAC & SQLDESPAFACITEM & SQLESTATUSFAC & "
 
     END
     ELSE
