@@ -4,7 +4,7 @@ Imports System.Net.Sockets
 Imports System.Reflection
 
 ''' <summary>
-''' Issue 5: la conexión de una empresa (Form2, Form3), su instalación, el supervisor (Form80), la
+''' La conexión de una empresa (Form2, Form3), su instalación, el supervisor (Form80), la
 ''' configuración y las partes DGII contra su sustituto (stubs/DGII).
 ''' </summary>
 Public Class ConexionPruebas
