@@ -32,8 +32,7 @@ Module Auditoria
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Crear Tabla de Auditoria", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            ' State 1 is ConnectionState.Open.
-            If (cnn.State = 1) Then cnn.Close()
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Sub
 
@@ -65,7 +64,7 @@ Module Auditoria
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Crear Registro de Auditoria", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            If (cnn.State = 1) Then cnn.Close()
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Sub
     Public Function MostrarAuditoria(ByRef Filtro_F As String, ByVal FechaDesde As String, ByVal FechaHasta As String) As DataTable 'System.Data.DataTable
@@ -112,7 +111,7 @@ Module Auditoria
             ' Callers get Nothing on any failure and must check for it.
             Return Nothing
         Finally
-            If (cnn.State = 1) Then cnn.Close()
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 End Module

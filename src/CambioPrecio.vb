@@ -17,7 +17,7 @@ Module CambioPrecio
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al borrar Vista productos (MOD CambioPrecio)", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            If (cnn.State = 1) Then cnn.Close()
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Sub
 
@@ -33,7 +33,7 @@ Module CambioPrecio
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al borrar Vista codigos de barra (MOD CambioPrecio)", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            If (cnn.State = 1) Then cnn.Close()
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Sub
 
@@ -49,7 +49,7 @@ Module CambioPrecio
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al borrar Procedimiento A. Camibio CodProd", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            If (cnn.State = 1) Then cnn.Close()
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Sub
     Public Sub BorrarProcCambioCodServ()
@@ -64,7 +64,7 @@ Module CambioPrecio
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al borrar Procedimiento A. Camibio CodServ", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            If (cnn.State = 1) Then cnn.Close()
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Sub
 
@@ -86,7 +86,7 @@ Module CambioPrecio
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Crear Vista productos de proveedores", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            If (cnn.State = 1) Then cnn.Close()
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Sub
 
@@ -102,7 +102,7 @@ Module CambioPrecio
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Crear Vista codigos de barras (MOD CambioPrecio)", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            If (cnn.State = 1) Then cnn.Close()
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Sub
 
@@ -150,7 +150,7 @@ Module CambioPrecio
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Crear Procedimiento A. CodProd", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            If (cnn.State = 1) Then cnn.Close()
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
 
     End Sub
@@ -187,7 +187,7 @@ Module CambioPrecio
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Crear Procedimiento A. CodServ", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            If (cnn.State = 1) Then cnn.Close()
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
 
     End Sub

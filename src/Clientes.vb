@@ -25,7 +25,7 @@ Module Clientes
             MessageBox.Show(ex.Message, "Error al Mostrar campo Usuarios", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return ""
         Finally
-            If (cnn.State = 1) Then cnn.Close()
+            If cnn.State = ConnectionState.Open Then cnn.Close()
         End Try
     End Function
 

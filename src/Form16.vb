@@ -289,7 +289,7 @@ Public Class Form16
 
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
         If TextBox1.Text = "" Then
-            MsgBox("Debe colocar un producto valido!!!", 48 + 0)
+            MsgBox("Debe colocar un producto valido!!!", MsgBoxStyle.Exclamation)
             TextBox1.Focus()
             Exit Sub
         End If
