@@ -6,7 +6,7 @@ Public Class Form42
     Dim ex As Integer
     Dim ey As Integer
     Dim Arrastre As Boolean
-    Private Sub Form55_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub Form42_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
 
         ProgressBar1.Visible = False

@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
 Public Class PerFormClav
-    Private Sub Form21_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub PerFormClav_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' The grid columns must exist before the loop below fills them, and CargarClaves runs last
         ' because it reads each row's CodNivl and sets the Si box.
         GridClavesNiveles()

@@ -1,7 +1,7 @@
 Imports System.IO
 Public Class ReportesTip1
 
-    Private Sub Form15_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub ReportesTip1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         CheckForIllegalCrossThreadCalls = False
         ' Shown only while the email attachment is being created.

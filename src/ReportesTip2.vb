@@ -104,7 +104,7 @@ Public Class ReportesTip2
         MultiData.Columns("FechaE").Width = 120
 
     End Sub
-    Private Sub DataProv_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles MultiData.CellFormatting
+    Private Sub MultiData_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles MultiData.CellFormatting
         If FuenteCelda Is Nothing Then FuenteCelda = New Font(e.CellStyle.Font.Name, 8, FontStyle.Regular)
         e.CellStyle.Font = FuenteCelda
 

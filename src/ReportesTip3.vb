@@ -2,7 +2,7 @@ Imports System.IO
 Public Class ReportesTip3
     Dim Det, Con As Boolean
     Dim NroD1, NroD2 As String
-    Private Sub ReportesTip2_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub ReportesTip3_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Control.CheckForIllegalCrossThreadCalls = False
         Panel2.Visible = False
         TextBox1.Text = Reportes.RepNumeroD_D
