@@ -103,7 +103,7 @@ Module ApiDGII
             For x As Integer = 0 To RNC_F.Length - 1
                 Dim Car As String = RNC_F(x)
                 If Car <> "" Then
-                    If Not IsNumeric(CStr(Car)) Then
+                    If Not IsNumeric(Car) Then
                         Throw New Exception("Solo se admiten numeros en consulta!!!")
                     End If
                 End If
