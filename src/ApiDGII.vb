@@ -168,8 +168,6 @@ Module ApiDGII
                 ' The result is six fields separated by "|": RNC, name, status, outcome, lookup
                 ' type and quota text.
                 MuestraConsulta = API_RNC_DET.RNC & "|" & API_RNC_DET.NOMBRE & "|" & API_RNC_DET.ESTADO & "|" & API_RNC_DET.SUCESO & "|" & API_RNC_DET.TIPO_CONS & "|" & API_RNC_DET.RESP_ASIG
-                ReaderResponse_F.Close()
-                HttpWebResponse_E.Close()
             Else
                 Throw New Exception("No se encontraron datos registrados de este contribuyente.!!!" & vbNewLine)
             End If
