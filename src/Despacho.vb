@@ -1147,6 +1147,7 @@ SELECT @NUMERRORS AS ERROR, ISNULL(@NumeroD,'') AS NUMEROD, ISNULL(@NroIDDESP, 0
             Parametros.Add(New SqlParameter("@ComentF" & Fila.Index, If(Coment_F, "")))
 
             SQPUNTERO3 = "---------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------
+    SET @NroIdDespFac=(SELECT TOP 1 IdDespFac FROM TALNORIODespaFac WHERE IdDesp=@NroIdDesp AND TipoFac=@TipoFacF" & Fila.Index & " AND NumeroF=@NumeroFF" & Fila.Index & ")
     IF @EsServConf=1
         BEGIN
             SET @CANT1=(SELECT COUNT(CodItem) FROM SAITEMFAC WITH (NOLOCK) WHERE NroLineaC=0 AND NumeroD='" & NumeroF_F & "' AND TipoFac='" & TipoFac_F & "' AND EntrCompleta=1)
@@ -1172,6 +1173,8 @@ SELECT @NUMERRORS AS ERROR, ISNULL(@NumeroD,'') AS NUMEROD, ISNULL(@NroIDDESP, 0
                                     SET @NUMERRORS=@NUMERRORS+@@ERROR;
                                END"
             SQLESTATUSFAC &= vbNewLine & SQPUNTERO3
+            Parametros.Add(New SqlParameter("@TipoFacF" & Fila.Index, TipoFac_F))
+            Parametros.Add(New SqlParameter("@NumeroFF" & Fila.Index, NumeroF_F))
 
             Panel.Refresh()
             Label1.Refresh()
@@ -1215,6 +1218,7 @@ SELECT @NUMERRORS AS ERROR, ISNULL(@NumeroD,'') AS NUMEROD, ISNULL(@NroIDDESP, 0
                 Dim CodClie_F As String = Fila.Cells("CodClie").FormattedValue
 
                 SQPUNTERO = "---------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------
+    SET @NroIdDespFac=(SELECT TOP 1 IdDespFac FROM TALNORIODespaFac WHERE IdDesp=@NroIdDesp AND TipoFac=@TipoFacI" & Fila.Index & " AND NumeroF=@NumeroFI" & Fila.Index & ")
     INSERT INTO TALNORIODespaFacItem (IdDesp,IdDespFac,TipoDoc,NumeroD,TipoFac,NumeroF,CodItem,NroLinea,NroLineaC,CantFac,CantEnt,Saldo,CodUsua,CodResp,StatusDesp,
                                  TPeso,TotalItem,TMtoTax,TPrecio,FechaT,FechaD,FechaF,Coment) 
                          VALUES (@NroIdDesp,@NroIdDespFac,'" & TipoDoc_F & "',@NumeroD,
@@ -1248,6 +1252,8 @@ SELECT @NUMERRORS AS ERROR, ISNULL(@NumeroD,'') AS NUMEROD, ISNULL(@NroIDDESP, 0
                 SQLDESPAFACITEM &= vbNewLine & SQPUNTERO
                 Parametros.Add(New SqlParameter("@ComentI" & Fila.Index, If(Coment_F, "")))
                 Parametros.Add(New SqlParameter("@DescripI" & Fila.Index, If(Descrip_F, "")))
+                Parametros.Add(New SqlParameter("@TipoFacI" & Fila.Index, NTipoFac_F))
+                Parametros.Add(New SqlParameter("@NumeroFI" & Fila.Index, NNumeroF_F))
 
                 Label1.Refresh()
                 Label2.Refresh()

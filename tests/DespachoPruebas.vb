@@ -264,6 +264,25 @@ Public Class DespachoPruebas
     End Sub
 
     <Fact>
+    Public Sub CadaFacturaDeLaEntregaGuardaSusLineasYSuEstado()
+        ' Dos facturas en la cabecera: las líneas y el estado de la primera no van a la última.
+        Copiar("A", "PRU-FAC1")
+        Copiar("A", "PRU-FAC2")
+        Dim F = Abrir("PRU-FAC1")
+        Try
+            EnUI(Sub()
+                     CType(F.DataFac.DataSource, DataTable).ImportRow(MostrarSAFACT("", "A", "PRU-FAC2", "", "", "", "", "", "").Rows(0))
+                     F.Button6.PerformClick()
+                 End Sub)
+            Assert.Empty(Guardar(F))
+            Assert.Equal("PRU-FAC1", Valor("SELECT NumeroF FROM TALNORIODespaFac WHERE IdDespFac=(SELECT TOP 1 IdDespFac FROM TALNORIODespaFacItem WHERE NumeroF='PRU-FAC1')"))
+            Assert.Equal("ET", Valor("SELECT StatusDesp FROM TALNORIODespaFac WHERE NumeroF='PRU-FAC1'"))
+        Finally
+            Cerrar(F)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ElDialogoDeGuardarTomaLosParametrosDeLoQueNoPuedeCambiar()
         ' Las preguntas nuevas nacen permitidas: se crean y luego se niegan con su parámetro.
         MostrarCampoPregMod("Resp", "18", 7)
