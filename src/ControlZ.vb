@@ -66,7 +66,7 @@ Module ControlZ
             ' midnight, so only rows whose FechaE has no time part match. Descending text order
             ' equals numeric order only while all numbers share the same length and zero padding,
             ' e.g. "00000010" sorts before "00000009".
-            cmd = New SqlClient.SqlCommand("SELECT DISTINCT(NumeroD) FROM CIACONTROLZ WHERE CodMod=@CodigoModulo AND EsServ=@EsServ AND FechaE=FORMAT(GETDATE(),'yyyyMMdd') ORDER BY NumeroD DESC")
+            cmd = New SqlClient.SqlCommand("SELECT DISTINCT(NumeroD) FROM TALNORIOControlZ WHERE CodMod=@CodigoModulo AND EsServ=@EsServ AND FechaE=FORMAT(GETDATE(),'yyyyMMdd') ORDER BY NumeroD DESC")
             cmd.Parameters.AddWithValue("@CodigoModulo", CodigoModulo)
             cmd.Parameters.AddWithValue("@EsServ", EsServ)
             cmd.Connection = cnn
@@ -126,7 +126,7 @@ Module ControlZ
                                   CAST(A.PU3Factor AS DECIMAL(18,2)) PU3Factor,
                                   CAST(A.PU3FactorN AS DECIMAL(18,2)) PU3FactorN,
                                   A.EsServ,A.FechaE
-                                  FROM CIACONTROLZ A
+                                  FROM TALNORIOControlZ A
                                   INNER JOIN SAPROD B ON B.CodProd=A.CodProd
                                   WHERE NumeroD=@NroD")
             cmd.Parameters.AddWithValue("@NroD", NroD)

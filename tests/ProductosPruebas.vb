@@ -290,6 +290,19 @@ Public Class ProductosPruebas
     End Sub
 
     <Fact>
+    Public Sub LosPreciosGuardadosHoySeListanPorDocumento()
+        Instalado()
+        Consultar("INSERT INTO TALNORIOControlZ (CodMod,CodProd,NumeroD,EsServ,FechaE) SELECT TOP 1 'PRB',CodProd,'PRBZ0001',0,CONVERT(DATE,GETDATE()) FROM SAPROD")
+        Dim Numeros As DataTable = Nothing, Filas As DataTable = Nothing
+        Assert.Empty(Mensajes(Sub()
+                                  Numeros = MostrarNroDControlZ("PRB", "0")
+                                  Filas = MostrarControlZ("PRBZ0001")
+                              End Sub))
+        Assert.Equal("PRBZ0001", Numeros.Rows(0)(0))
+        Assert.Equal(1, Filas.Rows.Count)
+    End Sub
+
+    <Fact>
     Public Sub LasPartesDanElCostoDelCompuesto()
         Dim F = Abrir()
         Crear(F, "PRBCOMP", "PRODUCTO COMPUESTO")
