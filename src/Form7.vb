@@ -364,6 +364,8 @@ Public Class Form7
             DataItem.Rows(Row).Cells("CantEnt").Value = DecCantEF + DataItem.Rows(Row).Cells("Cant").Value
         End If
 
+        ActStyleDataG(DataItem)
+
     End Sub
 
     Sub ActualizarAutomatic(ByRef TextBox As TextBox)
@@ -642,6 +644,8 @@ Public Class Form7
         Dim DtSeriales As DataTable
         If DataGridView.Rows.Count > 0 Then
             For Each R As DataGridViewRow In DataGridView.Rows
+                ' Each restyle starts from the loaded description, so the text below is added once.
+                R.Cells("Descrip").Value = CType(R.DataBoundItem, DataRowView).Row("Descrip", DataRowVersion.Original)
                 If R.Cells("EsUnid").FormattedValue = "1" Then
                     R.DefaultCellStyle.ForeColor = Color.FromArgb(64, 64, 64)
                 End If
